@@ -1,0 +1,54 @@
+Partial Class Form1
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents ProfilowanieUrządzeńfiskalnychToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents NaprawaBazyDanychdaneUprawnieńToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator7 As ToolStripSeparator
+    Friend WithEvents ss1 As StatusStrip
+    Friend WithEvents lb_status As ToolStripStatusLabel
+    Friend WithEvents pg1 As ToolStripProgressBar
+    Friend WithEvents PanelDwn_Inne As FlowLayoutPanel
+    Friend WithEvents bt_I_Upraw As Button
+    Friend WithEvents bt_I_KopiowUstaw As Button
+    Friend WithEvents bt_I_ZbiorczeUpr As Button
+    Friend WithEvents PanelDwn_Urz As FlowLayoutPanel
+    Friend WithEvents bt_U_Zestaw As Button
+    Friend WithEvents bt_U_Magazyn As Button
+    Friend WithEvents bt_U_Kasy As Button
+    Friend WithEvents bt_U_KasyTransfer As Button
+    Friend WithEvents bt_U_F9Podgl As Button
+    Friend WithEvents bt_U_Slowniki As Button
+    Friend WithEvents bt_U_Fiskalne As Button
+    Friend WithEvents PanelDwn_Osoba As FlowLayoutPanel
+    Friend WithEvents bt_O_Start As Button
+    Friend WithEvents bt_O_Zestwienia As Button
+    Friend WithEvents bt_O_Magazyny As Button
+    Friend WithEvents bt_O_Kasy As Button
+    Friend WithEvents bt_O_KasyTransfer As Button
+    Friend WithEvents bt_O_MagazynyMM As Button
+    Friend WithEvents bt_O_F9Podgl As Button
+    Friend WithEvents bt_O_Slowniki As Button
+    Friend WithEvents bt_O_Fiskalne As Button
+    Friend WithEvents bt_U_MagazynMM As Button
+    Friend WithEvents PanelTop As SplitContainer
+    Friend WithEvents PanelFill As SplitContainer
+    Friend WithEvents LPanelFill_Down2_ZAPISZ As Panel
+    Friend WithEvents LPanelFill_Down2_Zaznacz As Panel
+    Friend WithEvents LPanelFill_Top As Panel
+    Friend WithEvents LPanelFill_Fill As Panel
+    Friend WithEvents RPanelFill_Down As Panel
+    Friend WithEvents RPanelFill_Down2_Zaznacz As Panel
+    Friend WithEvents RPanelFill_Top As Panel
+    Friend WithEvents RPanelFill_Left As Panel
+    Friend WithEvents RPanelFill_Top_F8 As Panel
+    Friend WithEvents RPanelFill_Fill As Panel
+    Friend WithEvents LPanelFill_Top_Filtr As FlowLayoutPanel
+    Friend WithEvents RPanelFill_Top_Filtr As FlowLayoutPanel
+    Friend WithEvents LPanelFill_Top_F8 As Panel
+    Friend WithEvents RZaznacz As ContextMenuStrip
+    Friend WithEvents mnuRZaznaczWszystko As ToolStripMenuItem
+    Friend WithEvents mnuROdzanaczWszystko As ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator1 As ToolStripSeparator
+    Friend WithEvents mnuROdwrocZaznaczenie As ToolStripMenuItem
+    Friend WithEvents LZaznacz As ContextMenuStrip
+End Class
