@@ -37,5 +37,13 @@ Partial Class Form1
         ''' This breaks the plus-100 pairing: UrzFiskUsr is 9, but this is 114, not 109.
         ''' </summary>
         UrzFiskObj = 114
+        Update = 201
+        Delete = 202
+        Insert = 203
+        ZmianaUf = 204
+        Enable = 205
+        Disable = 206
+        SMSTest = 207
+        SendSMS = 208
     End Enum
 End Class

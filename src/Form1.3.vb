@@ -1,4 +1,4 @@
-Imports System.Data.SqlClient
+Imports SqlTransaction = System.Data.SqlClient.SqlTransaction
 Imports Wspolne_RALSAZA
 Imports solsavo.GlobalConst.UkladKontrolek
 Partial Public Class Form1

@@ -1,0 +1,3 @@
+' Miejsce na obsługę aktualizacji programu (Form1 trzyma tylko pole tego typu).
+Public Class UpdateProgramVersion
+End Class

@@ -1,0 +1,157 @@
+Imports System.Threading
+
+''' <summary>
+''' Starts the program once for the whole test run as the user starts it (My application, main
+''' form Form1 on its own UI thread) and drives it from the test thread: actions run on the UI
+''' thread, message boxes are answered and their texts kept, other dialogs get the test's handler.
+''' </summary>
+Public Module Aplikacja
+    Public Okno As Form1
+    Public ReadOnly Komunikaty As New List(Of String)
+    Public ReadOnly Odpowiedzi As New Queue(Of DialogResult)
+    Private ReadOnly ObslugaOkien As New Dictionary(Of Type, Action(Of Form))
+    Private WatekUI As Thread
+    Public ReadOnly PlikKonfiguracji As String = IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "ProfileGT.cfg")
+    Public ReadOnly Serwer As String = If(Environment.GetEnvironmentVariable("SQLSTUB_HOST"), "127.0.0.1") & "," & If(Environment.GetEnvironmentVariable("SQLSTUB_PORT"), "14330")
+    Public ReadOnly Login As String = If(Environment.GetEnvironmentVariable("SQLSTUB_LOGIN"), "sa")
+    Public ReadOnly Haslo As String = If(Environment.GetEnvironmentVariable("SQLSTUB_PASSWORD"), "Stub#Haslo1")
+    Public StartBezPolaczenia As Boolean
+
+    ''' <summary>A connection of the test's own to a database of the stand-in.</summary>
+    Public Function Polaczenie(Optional baza As String = "GT_FIRMA") As SqlConnection
+        Dim conn As New SqlConnection("server=" & Serwer & ";uid=" & Login & ";pwd=" & Haslo & ";database=" & baza & ";Pooling=false")
+        conn.Open()
+        Return conn
+    End Function
+
+    Public Function Wartosc(sql As String, Optional baza As String = "GT_FIRMA") As Object
+        Using conn = Polaczenie(baza), cmd As New SqlCommand(sql, conn)
+            Return cmd.ExecuteScalar()
+        End Using
+    End Function
+
+    Public Sub Wykonaj(sql As String, Optional baza As String = "GT_FIRMA")
+        Using conn = Polaczenie(baza), cmd As New SqlCommand(sql, conn)
+            cmd.ExecuteNonQuery()
+        End Using
+    End Sub
+
+    Public Function Lista(sql As String, Optional baza As String = "GT_FIRMA") As List(Of String)
+        Dim wynik As New List(Of String)
+        Using conn = Polaczenie(baza), cmd As New SqlCommand(sql, conn), r = cmd.ExecuteReader()
+            While r.Read()
+                wynik.Add(String.Join("|", Enumerable.Range(0, r.FieldCount).Select(Function(i) r.GetValue(i).ToString())))
+            End While
+        End Using
+        Return wynik
+    End Function
+
+    ''' <summary>
+    ''' The first call starts the program with settings that hold a wrong password: the connection
+    ''' dialog appears and is filled as a user fills it. Later calls return the running form.
+    ''' </summary>
+    Public Function Uruchom() As Form1
+        SyncLock Komunikaty
+            If Okno IsNot Nothing Then Return Okno
+            IO.File.WriteAllText(PlikKonfiguracji, "SqlSrv=" & Serwer & vbCrLf & "SqlLogin=" & Login & vbCrLf & "SqlHaslo=zle" & vbCrLf & "SqlBaza=GT_FIRMA" & vbCrLf)
+            NaOkno(Of fm_WybierzBazeSQL)(Sub(f)
+                                             StartBezPolaczenia = True
+                                             f.tx_SrvHaslo.Text = Haslo
+                                             f.bt_srvLogin.PerformClick()
+                                             f.cmb_BazaInsert.SelectedIndex = f.DTPodmioty.Rows.IndexOf(f.DTPodmioty.Select("pd_licEmail='GT_FIRMA'")(0))
+                                             f.bt_OK.PerformClick()
+                                         End Sub)
+            WatekUI = New Thread(Sub() Call New Global.solsavo.My.MyApplication().Run(New String() {}))
+            WatekUI.SetApartmentState(ApartmentState.STA)
+            WatekUI.IsBackground = True
+            WatekUI.Start()
+            Dim watcher As New Thread(AddressOf Pilnuj) With {.IsBackground = True}
+            watcher.Start()
+            Dim koniec = DateTime.Now.AddSeconds(120)
+            While DateTime.Now < koniec
+                Dim f = Okna().OfType(Of Form1)().FirstOrDefault()
+                If f IsNot Nothing AndAlso f.IsHandleCreated AndAlso Form1.loaded Then
+                    Okno = f
+                    Exit While
+                End If
+                Thread.Sleep(100)
+            End While
+            If Okno Is Nothing Then Throw New TimeoutException("Program nie wystartował: " & String.Join(" / ", Komunikaty))
+            Return Okno
+        End SyncLock
+    End Function
+
+    ''' <summary>The next dialog of type T shown gets this handler (run on the UI thread).</summary>
+    Public Sub NaOkno(Of T As Form)(obsluga As Action(Of T))
+        SyncLock ObslugaOkien
+            ObslugaOkien(GetType(T)) = Sub(f) obsluga(CType(f, T))
+        End SyncLock
+    End Sub
+
+    Private Function Okna() As List(Of Form)
+        For proba = 1 To 5
+            Try
+                Return Application.OpenForms.Cast(Of Form)().ToList()
+            Catch ex As InvalidOperationException
+            End Try
+        Next
+        Return New List(Of Form)
+    End Function
+
+    ''' <summary>Answers message boxes (queued answers, else Yes) and hands dialogs to their handlers.</summary>
+    Private Sub Pilnuj()
+        Do
+            For Each f In Okna()
+                Try
+                    If f.GetType().Name = "MessageBoxForm" AndAlso f.Visible Then
+                        f.Invoke(Sub()
+                                     Dim pole = f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+                                     SyncLock Komunikaty
+                                         Komunikaty.Add(If(pole IsNot Nothing, CStr(pole.GetValue(f)), f.Text))
+                                         f.DialogResult = If(Odpowiedzi.Count > 0, Odpowiedzi.Dequeue(), DialogResult.Yes)
+                                     End SyncLock
+                                 End Sub)
+                    Else
+                        Dim obsluga As Action(Of Form) = Nothing
+                        SyncLock ObslugaOkien
+                            If f.Visible AndAlso ObslugaOkien.TryGetValue(f.GetType(), obsluga) Then ObslugaOkien.Remove(f.GetType())
+                        End SyncLock
+                        If obsluga IsNot Nothing Then f.BeginInvoke(Sub() obsluga(f))
+                    End If
+                Catch ex As Exception
+                End Try
+            Next
+            Thread.Sleep(100)
+        Loop
+    End Sub
+
+    ''' <summary>Runs the action on the UI thread and waits for it, dialogs answered meanwhile.</summary>
+    Public Sub NaUI(akcja As Action)
+        Dim ar = Uruchom().BeginInvoke(akcja)
+        If Not ar.AsyncWaitHandle.WaitOne(TimeSpan.FromSeconds(120)) Then Throw New TimeoutException("Akcja nie skończyła się: " & String.Join(" / ", Komunikaty))
+        Okno.EndInvoke(ar)
+    End Sub
+
+    Public Function NaUI(Of T)(f As Func(Of T)) As T
+        Dim wynik As T
+        NaUI(Sub() wynik = f())
+        Return wynik
+    End Function
+
+    ''' <summary>Messages shown from now on.</summary>
+    Public Sub CzyscKomunikaty()
+        SyncLock Komunikaty
+            Komunikaty.Clear()
+            Odpowiedzi.Clear()
+        End SyncLock
+    End Sub
+
+    ''' <summary>A private member of the form (grids, handlers).</summary>
+    Public Function Pole(Of T)(nazwa As String) As T
+        Return CType(GetType(Form1).GetField(nazwa, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.Instance Or Reflection.BindingFlags.Static).GetValue(Okno), T)
+    End Function
+
+    Public Sub Wywolaj(nazwa As String, ParamArray argumenty() As Object)
+        GetType(Form1).GetMethod(nazwa, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.Instance).Invoke(Okno, argumenty)
+    End Sub
+End Module
