@@ -38,7 +38,7 @@ Partial Public Class Form1
                 ModId = 0
             Case opcjeEnum.MagazynyObj
                 nazwa_tab = "sl_MagazynProfil"
-                ModId = 5
+                ModId = 1
             Case opcjeEnum.KasyObj
                 nazwa_tab = "dks_KasaProfil"
                 ModId = 2

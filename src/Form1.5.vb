@@ -387,6 +387,12 @@ Partial Public Class Form1
                 ' The first column of DtLeft holds the object id and is stored trimmed.
                 prmObj.Value = rekord(0).ToString.Trim
                 CMD.CommandText = "INSERT INTO dbo." & tbl & " (" & prac & ", " & user & ") VALUES (@obj,@usr)"
+                ' Fiscal devices keep the default flag set in the grid.
+                If tbl = "uf_KonfiguracjaProfil" Then
+                    CMD.CommandText = "INSERT INTO dbo.uf_KonfiguracjaProfil (ukp_KonfiguracjaId, ukp_UzytkId, ukp_Domyslna) VALUES (@obj,@usr,@dom)"
+                    If Not CMD.Parameters.Contains("@dom") Then CMD.Parameters.Add("@dom", SqlDbType.Bit)
+                    CMD.Parameters("@dom").Value = CBool(rekord("uko_D"))
+                End If
                 CMD.ExecuteNonQuery()
             Next
             tran.Commit()

@@ -53,9 +53,10 @@ Partial Public Class Form1
                 .CommandType = CommandType.Text
                 ' The delete must run before the inserts so the stored links end up equal to
                 ' DtLeft. Table and column names cannot be parameters, so they come from the fixed
-                ' Select Case values above.
-                .CommandText = "DELETE FROM dbo." & tb_profil & " WHERE " & RekPf_Obj & " = @PozId"
+                ' Select Case values above. In demo mode only the DemoIdPrac link is replaced.
+                .CommandText = "DELETE FROM dbo." & tb_profil & " WHERE " & RekPf_Obj & " = @PozId" & If(Demo, " AND " & RekPf_Usr & "=@DemoIdPrac", "")
                 .Parameters.AddWithValue("@PozId", PozId)
+                .Parameters.AddWithValue("@DemoIdPrac", DemoIdPrac)
                 .ExecuteNonQuery()
 
 

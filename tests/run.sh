@@ -4,7 +4,7 @@
 set -euo pipefail
 cd "$(dirname "$0")/.."
 export MONO_IOMAP=all
-bash stubs/sqlserver/start.sh
+SQLSTUB_RESET=1 bash stubs/sqlserver/start.sh
 dotnet build tests/solsavo.Tests -c Release -nologo -v q
 runner=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe)
 set +e

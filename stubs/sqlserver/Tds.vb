@@ -69,7 +69,17 @@ Public Class TdsStream
 End Class
 
 Public Enum ColKind
-    Bit : Int : BigInt : Float : Real : Dec : NVar : NVarMax : VarBin : VarBinMax : DateTime
+    Bit
+    Int
+    BigInt
+    Float
+    Real
+    Dec
+    NVar
+    NVarMax
+    VarBin
+    VarBinMax
+    DateTime
 End Enum
 
 Public Class ColInfo
@@ -229,7 +239,8 @@ End Class
 
 ' Little-endian reader over one request message.
 Public Class TdsReader
-    Public ReadOnly D As Byte(), Pos As Integer
+    Public ReadOnly D As Byte()
+    Public Pos As Integer
     Public Sub New(d As Byte(), pos As Integer)
         Me.D = d : Me.Pos = pos
     End Sub

@@ -2,7 +2,14 @@
 Imports System.Text
 
 Public Enum TK
-    Word : QIdent : Str : Num : Var : SysVar : Op : WS
+    Word
+    QIdent
+    Str
+    Num
+    Var
+    SysVar
+    Op
+    WS
 End Enum
 
 Public Class Tok
@@ -237,50 +244,54 @@ Public Class Rewriter
         End If
         Return Range(a(0), a(1)).Trim()
     End Function
-    Private Sub Note(name As String)
+    Private _aliases As New HashSet(Of String)
+    ' Remembers how the statement spells a name: an alias (after AS) wins over the first other occurrence.
+    Private Sub Note(name As String, Optional isAlias As Boolean = False)
         Dim k = name.ToLowerInvariant()
+        If isAlias AndAlso Not _aliases.Contains(k) Then Spell(k) = name : _aliases.Add(k)
         If Not Spell.ContainsKey(k) Then Spell(k) = name
     End Sub
-    Private Function NamePart(tk As Tok) As String
-        Note(tk.Text)
-        If tk.Kind = TK.Word OrElse IsSimpleName(tk.Text) Then Return tk.Text
-        Return QuoteIdent(tk.Text)
+    Private Function NamePart(tok As Tok) As String
+        Note(tok.Text)
+        If tok.Kind = TK.Word OrElse IsSimpleName(tok.Text) Then Return tok.Text
+        Return QuoteIdent(tok.Text)
     End Function
 
     Private Function Range(a As Integer, b As Integer) As String
         Dim sb As New StringBuilder(), limit As String = Nothing, prev As Tok = Nothing, i = a
         While i < b
-            Dim tk = T(i)
-            Select Case tk.Kind
+            Dim tok = T(i)
+            Select Case tok.Kind
                 Case TK.WS
-                    sb.Append(If(tk.NL, vbLf, " "))
+                    sb.Append(If(tok.NL, vbLf, " "))
                 Case TK.Str
-                    If prev IsNot Nothing AndAlso prev.IsWord("AS") Then sb.Append(QuoteIdent(tk.Text)) Else sb.Append(QuoteLit(tk.Text))
+                    If prev IsNot Nothing AndAlso prev.IsWord("AS") Then sb.Append(QuoteIdent(tok.Text)) Else sb.Append(QuoteLit(tok.Text))
                 Case TK.Num
-                    If tk.Text.Length > 1 AndAlso (tk.Text(1) = "x"c OrElse tk.Text(1) = "X"c) Then
-                        sb.Append("'\x" & tk.Text.Substring(2) & "'::bytea")
+                    If tok.Text.Length > 1 AndAlso (tok.Text(1) = "x"c OrElse tok.Text(1) = "X"c) Then
+                        sb.Append("'\x" & tok.Text.Substring(2) & "'::bytea")
                     Else
-                        sb.Append(tk.Text)
+                        sb.Append(tok.Text)
                     End If
                 Case TK.Var
-                    sb.Append(Vars(tk.Text))
+                    sb.Append(Vars(tok.Text))
                 Case TK.SysVar
-                    sb.Append(SysVars(tk.Text.ToUpperInvariant()))
+                    sb.Append(SysVars(tok.Text.ToUpperInvariant()))
                 Case TK.Op
-                    If tk.Text = "(" Then
+                    If tok.Text = "(" Then
                         Dim j = FindClose(i)
                         sb.Append("(" & Range(i + 1, j) & ")") : i = j
-                    ElseIf tk.Text = "!<" Then
+                    ElseIf tok.Text = "!<" Then
                         sb.Append(">=")
-                    ElseIf tk.Text = "!>" Then
+                    ElseIf tok.Text = "!>" Then
                         sb.Append("<=")
                     Else
-                        sb.Append(tk.Text)
+                        sb.Append(tok.Text)
                     End If
                 Case TK.Word, TK.QIdent
+                    If prev IsNot Nothing AndAlso prev.IsWord("AS") Then Note(tok.Text, True)
                     i = NameOrWord(i, b, sb, limit)
             End Select
-            If tk.Kind <> TK.WS Then prev = tk
+            If tok.Kind <> TK.WS Then prev = tok
             i += 1
         End While
         If limit IsNot Nothing Then sb.Append(" LIMIT " & limit)
@@ -289,9 +300,9 @@ Public Class Rewriter
 
     ' Handles a word or a (multi-part) name starting at i; returns the index of the last token consumed.
     Private Function NameOrWord(i As Integer, b As Integer, sb As StringBuilder, ByRef limit As String) As Integer
-        Dim tk = T(i), u = tk.U
+        Dim tok = T(i), u = tok.U
         ' multi-part name chain
-        Dim parts As New List(Of Tok) From {tk}, j = i
+        Dim parts As New List(Of Tok) From {tok}, j = i
         While j + 1 < b AndAlso T(j + 1).IsOp(".")
             If j + 2 < b AndAlso (T(j + 2).Kind = TK.Word OrElse T(j + 2).Kind = TK.QIdent) Then
                 parts.Add(T(j + 2)) : j += 2
@@ -320,7 +331,7 @@ Public Class Rewriter
             sb.Append(String.Join(".", parts.Select(Function(p) If(p.IsOp("*"), "*", NamePart(p)))))
             Return j
         End If
-        If tk.Kind = TK.QIdent Then sb.Append(NamePart(tk)) : Return i
+        If tok.Kind = TK.QIdent Then sb.Append(NamePart(tok)) : Return i
         Dim nx = NextSig(i, b)
         Dim isCall = nx < b AndAlso T(nx).IsOp("(")
         If isCall AndAlso u = "WITH" Then Return FindClose(nx) ' table hints: WITH (NOLOCK)
@@ -354,11 +365,11 @@ Public Class Rewriter
                 Case "CHARINDEX" : sb.Append("strpos(" & ArgText(ar(1)) & ", " & ArgText(ar(0)) & ")") : Return c
                 Case "COUNT_BIG" : sb.Append("count(" & Range(nx + 1, c) & ")") : Return c
             End Select
-            Note(tk.Text) : sb.Append(tk.Text) : Return i
+            Note(tok.Text) : sb.Append(tok.Text) : Return i
         End If
         Select Case u
             Case "SELECT"
-                sb.Append(tk.Text)
+                sb.Append(tok.Text)
                 Dim k = NextSig(i, b)
                 If k < b AndAlso T(k).IsWord("DISTINCT", "ALL") Then sb.Append(" " & T(k).Text) : i = k : k = NextSig(k, b)
                 If k < b AndAlso T(k).IsWord("TOP") Then
@@ -376,8 +387,8 @@ Public Class Rewriter
             Case "LIKE" : sb.Append("ILIKE") : Return i
             Case "CURRENT_TIMESTAMP" : sb.Append("compat.getdate()") : Return i
         End Select
-        If tk.Kind = TK.Word Then Note(tk.Text)
-        sb.Append(tk.Text)
+        If tok.Kind = TK.Word Then Note(tok.Text)
+        sb.Append(tok.Text)
         Return i
     End Function
 

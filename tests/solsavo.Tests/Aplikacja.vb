@@ -148,10 +148,59 @@ Public Module Aplikacja
 
     ''' <summary>A private member of the form (grids, handlers).</summary>
     Public Function Pole(Of T)(nazwa As String) As T
-        Return CType(GetType(Form1).GetField(nazwa, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.Instance Or Reflection.BindingFlags.Static).GetValue(Okno), T)
+        Const Flagi = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.Instance Or Reflection.BindingFlags.Static
+        Dim wlasciwosc = GetType(Form1).GetProperty(nazwa, Flagi)
+        If wlasciwosc IsNot Nothing Then Return CType(wlasciwosc.GetValue(Okno), T)
+        Return CType(GetType(Form1).GetField(nazwa, Flagi).GetValue(Okno), T)
     End Function
 
     Public Sub Wywolaj(nazwa As String, ParamArray argumenty() As Object)
         GetType(Form1).GetMethod(nazwa, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.Instance).Invoke(Okno, argumenty)
     End Sub
+End Module
+
+''' <summary>Steps a user takes on the main form.</summary>
+Public Module Kroki
+    ''' <summary>Clicks a button or menu item of Form1 by its name (on the UI thread).</summary>
+    Public Sub Kliknij(nazwa As String)
+        Dim element = Pole(Of Object)(nazwa)
+        If TypeOf element Is Button Then CType(element, Button).PerformClick() Else CType(element, ToolStripItem).PerformClick()
+    End Sub
+
+    Public Sub WybierzPracownika(id As Integer)
+        Okno.cmb_Pracownik.SelectedIndex = Form1.DtPracownicy.Rows.IndexOf(Form1.DtPracownicy.Select("uz_id=" & id)(0))
+    End Sub
+
+    Public Sub WybierzObiekt(id As Integer)
+        Okno.cmb_Pracownik.SelectedIndex = Form1.DtMgx.Rows.IndexOf(Form1.DtMgx.Select("mgx_id=" & id)(0))
+    End Sub
+
+    ''' <summary>Ticks the rows of a grid's table whose column 0 holds one of the ids.</summary>
+    Public Sub Zaznacz(dt As DataTable, kolumna As String, ParamArray id() As Integer)
+        For Each w As DataRow In dt.Rows
+            If id.Contains(CInt(w(0))) Then w(kolumna) = True
+        Next
+    End Sub
+
+    ''' <summary>Selects the grid rows whose column 0 holds one of the ids.</summary>
+    Public Sub ZaznaczWiersze(grid As DataGridView, ParamArray id() As Integer)
+        grid.ClearSelection()
+        For Each w As DataGridViewRow In grid.Rows
+            If id.Contains(CInt(w.Cells(0).Value)) Then
+                w.Selected = True
+                grid.CurrentCell = w.Cells(grid.Columns.Cast(Of DataGridViewColumn).First(Function(c) c.Visible).Index)
+            End If
+        Next
+        For Each w As DataGridViewRow In grid.Rows
+            w.Selected = id.Contains(CInt(w.Cells(0).Value))
+        Next
+    End Sub
+
+    Public Function Ids(dt As DataTable, Optional widoczne As Boolean = False) As List(Of Integer)
+        Return If(widoczne, dt.DefaultView.Cast(Of DataRowView).Select(Function(w) CInt(w(0))), dt.Rows.Cast(Of DataRow).Select(Function(w) CInt(w(0)))).OrderBy(Function(i) i).ToList()
+    End Function
+
+    Public Function IdsZBazy(sql As String, Optional baza As String = "GT_FIRMA") As List(Of Integer)
+        Return Lista(sql, baza).Select(Function(s) CInt(s)).OrderBy(Function(i) i).ToList()
+    End Function
 End Module
