@@ -51,11 +51,12 @@ Public Module Aplikacja
     ''' dialog appears and is filled as a user fills it. Later calls return the running form.
     ''' </summary>
     Public Function Uruchom() As Form1
-        SyncLock Komunikaty
+        SyncLock ObslugaOkien.Keys
             If Okno IsNot Nothing Then Return Okno
             IO.File.WriteAllText(PlikKonfiguracji, "SqlSrv=" & Serwer & vbCrLf & "SqlLogin=" & Login & vbCrLf & "SqlHaslo=zle" & vbCrLf & "SqlBaza=GT_FIRMA" & vbCrLf)
             NaOkno(Of fm_WybierzBazeSQL)(Sub(f)
                                              StartBezPolaczenia = True
+                                             f.ch_InnySQL.Checked = True
                                              f.tx_SrvHaslo.Text = Haslo
                                              f.bt_srvLogin.PerformClick()
                                              f.cmb_BazaInsert.SelectedIndex = f.DTPodmioty.Rows.IndexOf(f.DTPodmioty.Select("pd_licEmail='GT_FIRMA'")(0))
@@ -98,30 +99,49 @@ Public Module Aplikacja
         Return New List(Of Form)
     End Function
 
-    ''' <summary>Answers message boxes (queued answers, else Yes) and hands dialogs to their handlers.</summary>
+    ''' <summary>
+    ''' Answers the topmost message box (queued answers, else Yes) and, while none is open, hands
+    ''' dialogs to their handlers.
+    ''' </summary>
     Private Sub Pilnuj()
+        Dim obsluzone As New HashSet(Of Form)
         Do
-            For Each f In Okna()
-                Try
-                    If f.GetType().Name = "MessageBoxForm" AndAlso f.Visible Then
-                        f.Invoke(Sub()
-                                     Dim pole = f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
-                                     SyncLock Komunikaty
-                                         Komunikaty.Add(If(pole IsNot Nothing, CStr(pole.GetValue(f)), f.Text))
-                                         f.DialogResult = If(Odpowiedzi.Count > 0, Odpowiedzi.Dequeue(), DialogResult.Yes)
-                                     End SyncLock
-                                 End Sub)
-                    Else
+            Dim otwarte = Okna().Where(Function(o) o.Visible AndAlso o.IsHandleCreated).ToList()
+            Dim komunikat = otwarte.LastOrDefault(Function(o) o.GetType().Name = "MessageBoxForm")
+            Try
+                If komunikat IsNot Nothing Then
+                    If obsluzone.Add(komunikat) Then
+                        komunikat.BeginInvoke(Sub()
+                                                  Dim pole = komunikat.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+                                                  SyncLock Komunikaty
+                                                      Komunikaty.Add(CStr(pole.GetValue(komunikat)))
+                                                      komunikat.DialogResult = If(Odpowiedzi.Count > 0, Odpowiedzi.Dequeue(), DialogResult.Yes)
+                                                  End SyncLock
+                                              End Sub)
+                    End If
+                Else
+                    For Each f In otwarte
                         Dim obsluga As Action(Of Form) = Nothing
                         SyncLock ObslugaOkien
-                            If f.Visible AndAlso ObslugaOkien.TryGetValue(f.GetType(), obsluga) Then ObslugaOkien.Remove(f.GetType())
+                            If ObslugaOkien.TryGetValue(f.GetType(), obsluga) Then ObslugaOkien.Remove(f.GetType())
                         End SyncLock
-                        If obsluga IsNot Nothing Then f.BeginInvoke(Sub() obsluga(f))
-                    End If
-                Catch ex As Exception
-                End Try
-            Next
-            Thread.Sleep(100)
+                        If obsluga IsNot Nothing Then
+                            Dim okno = f
+                            okno.BeginInvoke(Sub()
+                                                 Try
+                                                     obsluga(okno)
+                                                 Catch ex As Exception
+                                                     SyncLock Komunikaty
+                                                         Komunikaty.Add(okno.GetType().Name & ": " & ex.ToString())
+                                                     End SyncLock
+                                                 End Try
+                                             End Sub)
+                        End If
+                    Next
+                End If
+            Catch ex As Exception
+            End Try
+            Thread.Sleep(200)
         Loop
     End Sub
 
