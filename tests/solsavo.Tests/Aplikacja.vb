@@ -16,6 +16,7 @@ Public Module Aplikacja
     Public ReadOnly Login As String = If(Environment.GetEnvironmentVariable("SQLSTUB_LOGIN"), "sa")
     Public ReadOnly Haslo As String = If(Environment.GetEnvironmentVariable("SQLSTUB_PASSWORD"), "Stub#Haslo1")
     Public StartBezPolaczenia As Boolean
+    Public OpcjePoStarcie As Form1.opcjeEnum = -1
 
     ''' <summary>A connection of the test's own to a database of the stand-in.</summary>
     Public Function Polaczenie(Optional baza As String = "GT_FIRMA") As SqlConnection
@@ -54,14 +55,7 @@ Public Module Aplikacja
         SyncLock ObslugaOkien.Keys
             If Okno IsNot Nothing Then Return Okno
             IO.File.WriteAllText(PlikKonfiguracji, "SqlSrv=" & Serwer & vbCrLf & "SqlLogin=" & Login & vbCrLf & "SqlHaslo=zle" & vbCrLf & "SqlBaza=GT_FIRMA" & vbCrLf)
-            NaOkno(Of fm_WybierzBazeSQL)(Sub(f)
-                                             StartBezPolaczenia = True
-                                             f.ch_InnySQL.Checked = True
-                                             f.tx_SrvHaslo.Text = Haslo
-                                             f.bt_srvLogin.PerformClick()
-                                             f.cmb_BazaInsert.SelectedIndex = f.DTPodmioty.Rows.IndexOf(f.DTPodmioty.Select("pd_licEmail='GT_FIRMA'")(0))
-                                             f.bt_OK.PerformClick()
-                                         End Sub)
+            NaOkno(Of fm_WybierzBazeSQL)(AddressOf PodajHaslo)
             WatekUI = New Thread(Sub() Call New Global.solsavo.My.MyApplication().Run(New String() {}))
             WatekUI.SetApartmentState(ApartmentState.STA)
             WatekUI.IsBackground = True
@@ -78,9 +72,27 @@ Public Module Aplikacja
                 Thread.Sleep(100)
             End While
             If Okno Is Nothing Then Throw New TimeoutException("Program nie wystartował: " & String.Join(" / ", Komunikaty))
+            OpcjePoStarcie = NaUI(Function() Okno.opcje)
             Return Okno
         End SyncLock
     End Function
+
+    Public Sub Zakoncz()
+        WatekUI.Join(TimeSpan.FromSeconds(20))
+    End Sub
+
+    ''' <summary>The connection dialog at the start: the user types the right password and reads the list again.</summary>
+    Private Sub PodajHaslo(f As fm_WybierzBazeSQL)
+        If f.Cursor Is Cursors.WaitCursor Then
+            NaOkno(Of fm_WybierzBazeSQL)(AddressOf PodajHaslo)
+            Return
+        End If
+        StartBezPolaczenia = True
+        f.ch_InnySQL.Checked = True
+        f.tx_SrvHaslo.Text = Haslo
+        WybierzBazeWOknie("GT_FIRMA")
+        f.bt_srvLogin.PerformClick()
+    End Sub
 
     ''' <summary>The next dialog of type T shown gets this handler (run on the UI thread).</summary>
     Public Sub NaOkno(Of T As Form)(obsluga As Action(Of T))
@@ -224,3 +236,38 @@ Public Module Kroki
         Return Lista(sql, baza).Select(Function(s) CInt(s)).OrderBy(Function(i) i).ToList()
     End Function
 End Module
+
+Public Module OknoBazy
+    ''' <summary>
+    ''' The next connection dialog picks the company database `nazwa` once its list is read (a
+    ''' handler that comes too early waits for the next round).
+    ''' </summary>
+    Public Sub WybierzBazeWOknie(nazwa As String, Optional zobaczone As Action = Nothing)
+        NaOkno(Of fm_WybierzBazeSQL)(Sub(f)
+                                         If f.DTPodmioty.Columns.Count = 0 OrElse f.Cursor Is Cursors.WaitCursor Then
+                                             WybierzBazeWOknie(nazwa, zobaczone)
+                                             Return
+                                         End If
+                                         If zobaczone IsNot Nothing Then zobaczone()
+                                         f.cmb_BazaInsert.SelectedIndex = f.DTPodmioty.Rows.IndexOf(f.DTPodmioty.Select("pd_licEmail='" & nazwa & "'")(0))
+                                         f.bt_OK.PerformClick()
+                                     End Sub)
+    End Sub
+End Module
+
+''' <summary>All tests share the one running program, one after another; it is ended after the last.</summary>
+<CollectionDefinition("Program")>
+Public Class ProgramKolekcja
+    Implements ICollectionFixture(Of KoniecProgramu)
+End Class
+
+Public Class KoniecProgramu
+    Implements IDisposable
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        If Okno Is Nothing Then Return
+        Okno.zapisane = True
+        Okno.BeginInvoke(Sub() Application.Exit())
+        Aplikacja.Zakoncz()
+    End Sub
+End Class

@@ -1,4 +1,5 @@
 ''' <summary>Copying settings between employees (issue 8).</summary>
+<Collection("Program")>
 Public Class KopiowanieTests
     Private Shared ReadOnly Profile As String() = {"zst_EwidProfil", "sl_MagazynProfil", "sl_MagazynPrzesunieciaProfil", "dks_KasaProfil", "dks_KasaTransferProfil", "gt_TransformacjaProfil", "sl__SlownikProfil"}
 
@@ -64,10 +65,7 @@ Public Class KopiowanieTests
         Assert.Contains("W wersji DEMO opcja kopiowania danych z innej bazy nie jest dostępna", Komunikaty)
 
         Dim wzorzec = CInt(Wartosc("SELECT MIN(uz_Id) FROM dbo.pd_Uzytkownik WHERE uz_Id>1 AND uz_Id IN (SELECT cg_User FROM dbo.gr__Konfiguracja)", "GT_WZOR"))
-        NaOkno(Of fm_WybierzBazeSQL)(Sub(f)
-                                         f.cmb_BazaInsert.SelectedIndex = f.DTPodmioty.Rows.IndexOf(f.DTPodmioty.Select("pd_licEmail='GT_WZOR'")(0))
-                                         f.bt_OK.PerformClick()
-                                     End Sub)
+        WybierzBazeWOknie("GT_WZOR")
         Try
             Form1.WersjaDoPisania = True
             Form1.Demo = False

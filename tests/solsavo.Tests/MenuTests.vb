@@ -1,17 +1,11 @@
 ''' <summary>Settings and help menus, exit and the licence login (issue 9).</summary>
+<Collection("Program")>
 Public Class MenuTests
-    Private Shared Sub WybierzBaze(nazwa As String)
-        NaOkno(Of fm_WybierzBazeSQL)(Sub(f)
-                                         f.cmb_BazaInsert.SelectedIndex = f.DTPodmioty.Rows.IndexOf(f.DTPodmioty.Select("pd_licEmail='" & nazwa & "'")(0))
-                                         f.bt_OK.PerformClick()
-                                     End Sub)
-    End Sub
-
     <Fact>
     Public Sub Zmien_podmiot_przeladowuje_program_na_innej_bazie_i_zapisuje_wybor()
         Uruchom()
         Try
-            WybierzBaze("GT_WZOR")
+            WybierzBazeWOknie("GT_WZOR")
             NaUI(Sub()
                      Kliknij("bt_O_Magazyny")
                      Kliknij("mnu_zmienpdm")
@@ -21,7 +15,7 @@ Public Class MenuTests
                  End Sub)
             Assert.Contains("SqlBaza=GT_WZOR", IO.File.ReadAllText(PlikKonfiguracji))
         Finally
-            WybierzBaze("GT_FIRMA")
+            WybierzBazeWOknie("GT_FIRMA")
             NaUI(Sub() Kliknij("mnu_zmienpdm"))
         End Try
         Assert.Equal("GT_FIRMA", NaUI(Function() Okno.Myconn.SqlConn.Database), ignoreCase:=True)
@@ -44,11 +38,7 @@ Public Class MenuTests
         Assert.Contains("VStr6=" & Form1.konf.VStr6, IO.File.ReadAllText(PlikKonfiguracji))
 
         NaOkno(Of fm_konfiguracja)(Sub(f) f.bt_konfigDB.PerformClick())
-        NaOkno(Of fm_WybierzBazeSQL)(Sub(f)
-                                         polaczenie = True
-                                         f.cmb_BazaInsert.SelectedIndex = f.DTPodmioty.Rows.IndexOf(f.DTPodmioty.Select("pd_licEmail='GT_FIRMA'")(0))
-                                         f.bt_OK.PerformClick()
-                                     End Sub)
+        WybierzBazeWOknie("GT_FIRMA", Sub() polaczenie = True)
         NaUI(Sub() Kliknij("mnu_konfiguracja"))
         Assert.True(polaczenie)
     End Sub
@@ -95,6 +85,7 @@ Public Class MenuTests
         CzyscKomunikaty()
         Odpowiedzi.Enqueue(DialogResult.No)
         NaUI(Sub()
+                 Kliknij("bt_O_Magazyny")
                  Okno.zapisane = False
                  Kliknij("bt_Rend")
                  Assert.True(Okno.Visible)

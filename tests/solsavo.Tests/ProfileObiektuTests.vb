@@ -1,4 +1,5 @@
 ''' <summary>Profiles from the object's side (issue 6).</summary>
+<Collection("Program")>
 Public Class ProfileObiektuTests
     <Theory>
     <InlineData("bt_U_Zestaw", "zst_EwidProfil")>

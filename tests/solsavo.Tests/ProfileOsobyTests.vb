@@ -1,4 +1,5 @@
 ''' <summary>Profiles from the employee's side (issue 5).</summary>
+<Collection("Program")>
 Public Class ProfileOsobyTests
     <Theory>
     <InlineData("bt_O_Zestwienia", "zst_EwidProfil")>
@@ -92,11 +93,13 @@ Public Class ProfileOsobyTests
                  Kliknij("bt_O_Fiskalne")
                  WybierzPracownika(2)
                  Okno.cmbMUFstat.Menu.Items.Cast(Of ToolStripItem).First(Function(i) Equals(i.Tag, 2)).PerformClick()
-                 Assert.All(Form1.DtRight.DefaultView.Cast(Of DataRowView), Sub(w) Assert.True(CBool(w("uko_Usunieta"))))
+                 Dim widoczne = Function() Form1.DtLeft.DefaultView.Cast(Of DataRowView).Concat(Form1.DtRight.DefaultView.Cast(Of DataRowView)).ToList()
+                 Assert.NotEmpty(widoczne())
+                 Assert.All(widoczne(), Sub(w) Assert.True(CBool(w("uko_Usunieta"))))
                  Okno.cmbMUFstat.Menu.Items.Cast(Of ToolStripItem).First(Function(i) Equals(i.Tag, -1)).PerformClick()
                  Okno.opcUFrodz.Menu.Items.Cast(Of ToolStripItem).First(Function(i) Equals(i.Tag, 32)).PerformClick()
-                 Assert.NotEmpty(Form1.DtRight.DefaultView)
-                 Assert.All(Form1.DtRight.DefaultView.Cast(Of DataRowView), Sub(w) Assert.Equal(32, CInt(w("ust_Typ"))))
+                 Assert.NotEmpty(widoczne())
+                 Assert.All(widoczne(), Sub(w) Assert.Equal(32, CInt(w("ust_Typ"))))
                  Okno.opcUFrodz.Menu.Items.Cast(Of ToolStripItem).First(Function(i) Equals(i.Tag, 32)).PerformClick()
                  Okno.zapisane = True
              End Sub)

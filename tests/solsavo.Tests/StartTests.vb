@@ -1,11 +1,12 @@
 ''' <summary>The program's start (issues 2 and 4).</summary>
+<Collection("Program")>
 Public Class StartTests
     <Fact>
     Public Sub Start_otwiera_Form1_na_ekranie_Start_w_DEMO()
         Dim f = Uruchom()
         NaUI(Sub()
                  Assert.True(f.Visible)
-                 Assert.Equal(Form1.opcjeEnum.Start, f.opcje)
+                 Assert.Equal(Form1.opcjeEnum.Start, OpcjePoStarcie)
                  Assert.True(Form1.Demo)
                  Assert.True(f.werDem.Visible)
                  Assert.False(Form1.WersjaDoPisania)

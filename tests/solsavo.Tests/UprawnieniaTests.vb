@@ -1,4 +1,5 @@
 ''' <summary>Employee permissions, bulk permissions and the repair of the permission data (issue 7).</summary>
+<Collection("Program")>
 Public Class UprawnieniaTests
     <Fact>
     Public Sub Uprawnienia_pracownika_zapisuje_zaznaczenia_i_magazyn_domyslny()
