@@ -5,8 +5,8 @@ Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 
     ''' <summary>
-    ''' Replaces the whole user list of one object. All links for PozId are deleted, then one row is
-    ''' inserted per user in DtLeft, all in one transaction. An unsupported opcje returns False
+    ''' Replaces the whole user list of one object. All links for PozId are deleted (in demo mode only
+    ''' DemoIdPrac's), then one row is inserted per user in DtLeft, all in one transaction. An unsupported opcje returns False
     ''' before the database is touched.
     ''' </summary>
     Private Function zapisz_profil_pozycja(ByVal PozId As String) As Boolean

@@ -23,38 +23,31 @@ Public Module Wspolne_RALSAZA
     ' Zapytanie do nowej tabeli dt; run=False nic nie robi i zwraca False; błąd: blad(errorText) gdy errorText nie jest Nothing.
     Public Function sql_Select(conn As SqlConnection, run As Boolean, ByRef dt As DataTable, sql As String, errorText As String, Optional trans As SqlTransaction = Nothing, Optional timeout As Integer = 30, Optional parameters() As SqlParameter = Nothing) As Boolean
         If Not run Then Return False
-        dt = New DataTable
-        Try
-            If conn.State <> ConnectionState.Open Then conn.Open()
-            Using cmd As New SqlCommand(sql, conn, trans)
-                cmd.CommandTimeout = Math.Max(0, timeout)
-                If parameters IsNot Nothing Then cmd.Parameters.AddRange(parameters)
-                Try
-                    Using da As New SqlDataAdapter(cmd)
-                        da.Fill(dt)
-                    End Using
-                Finally
-                    cmd.Parameters.Clear()
-                End Try
-            End Using
-            Return True
-        Catch ex As Exception
-            If errorText IsNot Nothing Then blad(errorText, ex)
-            Return False
-        End Try
+        Dim wynik As New DataTable
+        dt = wynik
+        Return WykonajPolecenie(conn, sql, errorText, trans, parameters, timeout, Sub(cmd)
+                                                                                        Using da As New SqlDataAdapter(cmd)
+                                                                                            da.Fill(wynik)
+                                                                                        End Using
+                                                                                    End Sub)
     End Function
 
     ' ExecuteNonQuery; zasady run/błędów jak sql_Select; puste sql = True bez wykonania.
     Public Function sql_Exec(conn As SqlConnection, run As Boolean, sql As String, errorText As String, Optional trans As SqlTransaction = Nothing, Optional parameters() As SqlParameter = Nothing, Optional timeout As Integer = 30) As Boolean
         If Not run Then Return False
         If String.IsNullOrWhiteSpace(sql) Then Return True
+        Return WykonajPolecenie(conn, sql, errorText, trans, parameters, timeout, Sub(cmd) cmd.ExecuteNonQuery())
+    End Function
+
+    ' Polecenie na conn (otwieranym gdy zamknięte) w trans; parametry zdejmowane po wykonaniu, by wywołujący mógł ich użyć ponownie.
+    Private Function WykonajPolecenie(conn As SqlConnection, sql As String, errorText As String, trans As SqlTransaction, parameters() As SqlParameter, timeout As Integer, akcja As Action(Of SqlCommand)) As Boolean
         Try
             If conn.State <> ConnectionState.Open Then conn.Open()
             Using cmd As New SqlCommand(sql, conn, trans)
                 cmd.CommandTimeout = Math.Max(0, timeout)
                 If parameters IsNot Nothing Then cmd.Parameters.AddRange(parameters)
                 Try
-                    cmd.ExecuteNonQuery()
+                    akcja(cmd)
                 Finally
                     cmd.Parameters.Clear()
                 End Try
