@@ -1,20 +1,11 @@
 ' Stand-in for Microsoft SQL Server: TDS 7.x wire format (packets, response tokens, LOGIN7 and RPC parsing).
 Imports System.IO
-Imports System.Numerics
 Imports System.Text
 
 Public Module TdsConst
     ' Polish_CI_AS: LCID 0x0415, ignore case/kana/width, code page 1250.
     Public ReadOnly Collation As Byte() = {&H15, &H4, &HD0, &H0, &H0}
     Public Const DoneMore As Integer = 1, DoneError As Integer = 2, DoneCount As Integer = &H10, DoneAttn As Integer = &H20
-    Public Function CodePageOf(coll As Byte(), off As Integer) As Encoding
-        Dim lcid = (coll(off) Or (CInt(coll(off + 1)) << 8) Or ((CInt(coll(off + 2)) And &HF) << 16))
-        Select Case lcid
-            Case &H405, &H415, &H40E, &H418, &H41A, &H41B, &H424, &H41C : Return Encoding.GetEncoding(1250)
-            Case &H419, &H402, &H422, &H423 : Return Encoding.GetEncoding(1251)
-            Case Else : Return Encoding.GetEncoding(1252)
-        End Select
-    End Function
 End Module
 
 ' Reads and writes whole TDS messages over a stream, splitting replies into packets.
@@ -71,19 +62,13 @@ End Class
 Public Enum ColKind
     Bit
     Int
-    BigInt
-    Float
-    Real
-    Dec
     NVar
-    NVarMax
     VarBin
-    VarBinMax
     DateTime
 End Enum
 
 Public Class ColInfo
-    Public Name As String, Kind As ColKind, Scale As Integer
+    Public Name As String, Kind As ColKind
 End Class
 
 ' Builds the token stream of one reply.
@@ -95,13 +80,10 @@ Public Class TokenWriter
         W = New BinaryWriter(Ms)
     End Sub
     Public Sub BVarChar(s As String)
-        s = If(s, "")
-        If s.Length > 255 Then s = s.Substring(0, 255)
         W.Write(CByte(s.Length)) : W.Write(Encoding.Unicode.GetBytes(s))
     End Sub
     Public Sub USVarChar(s As String)
-        s = If(s, "")
-        W.Write(CUShort(Math.Min(s.Length, 65535))) : W.Write(Encoding.Unicode.GetBytes(s))
+        W.Write(CUShort(s.Length)) : W.Write(Encoding.Unicode.GetBytes(s))
     End Sub
     Private Sub WithLen(token As Byte, body As Action(Of TokenWriter))
         Dim t As New TokenWriter()
@@ -160,14 +142,8 @@ Public Class TokenWriter
             Select Case c.Kind
                 Case ColKind.Bit : W.Write(CByte(&H68)) : W.Write(CByte(1))
                 Case ColKind.Int : W.Write(CByte(&H26)) : W.Write(CByte(4))
-                Case ColKind.BigInt : W.Write(CByte(&H26)) : W.Write(CByte(8))
-                Case ColKind.Float : W.Write(CByte(&H6D)) : W.Write(CByte(8))
-                Case ColKind.Real : W.Write(CByte(&H6D)) : W.Write(CByte(4))
-                Case ColKind.Dec : W.Write(CByte(&H6A)) : W.Write(CByte(17)) : W.Write(CByte(38)) : W.Write(CByte(c.Scale))
                 Case ColKind.NVar : W.Write(CByte(&HE7)) : W.Write(CUShort(8000)) : W.Write(Collation)
-                Case ColKind.NVarMax : W.Write(CByte(&HE7)) : W.Write(CUShort(&HFFFF)) : W.Write(Collation)
                 Case ColKind.VarBin : W.Write(CByte(&HA5)) : W.Write(CUShort(8000))
-                Case ColKind.VarBinMax : W.Write(CByte(&HA5)) : W.Write(CUShort(&HFFFF))
                 Case ColKind.DateTime : W.Write(CByte(&H6F)) : W.Write(CByte(8))
             End Select
             BVarChar(c.Name)
@@ -183,38 +159,11 @@ Public Class TokenWriter
                     If isNull Then W.Write(CByte(0)) Else W.Write(CByte(1)) : W.Write(CByte(If(CBool(v), 1, 0)))
                 Case ColKind.Int
                     If isNull Then W.Write(CByte(0)) Else W.Write(CByte(4)) : W.Write(CInt(v))
-                Case ColKind.BigInt
-                    If isNull Then W.Write(CByte(0)) Else W.Write(CByte(8)) : W.Write(CLng(v))
-                Case ColKind.Float
-                    If isNull Then W.Write(CByte(0)) Else W.Write(CByte(8)) : W.Write(CDbl(v))
-                Case ColKind.Real
-                    If isNull Then W.Write(CByte(0)) Else W.Write(CByte(4)) : W.Write(CSng(v))
-                Case ColKind.Dec
-                    If isNull Then
-                        W.Write(CByte(0))
-                    Else
-                        Dim d = CDec(v)
-                        Dim bits = Decimal.GetBits(d), sc = (bits(3) >> 16) And &HFF
-                        Dim mag = New BigInteger(CUInt(bits(0))) + (New BigInteger(CUInt(bits(1))) << 32) + (New BigInteger(CUInt(bits(2))) << 64)
-                        If c.Scale > sc Then mag *= BigInteger.Pow(10, c.Scale - sc) Else If c.Scale < sc Then mag /= BigInteger.Pow(10, sc - c.Scale)
-                        Dim mb = mag.ToByteArray(), buf(15) As Byte
-                        Array.Copy(mb, buf, Math.Min(16, mb.Length))
-                        W.Write(CByte(17)) : W.Write(CByte(If(d < 0, 0, 1))) : W.Write(buf)
-                    End If
                 Case ColKind.NVar
                     If isNull Then
                         W.Write(CUShort(&HFFFF))
                     Else
                         Dim b = Encoding.Unicode.GetBytes(CStr(v)) : W.Write(CUShort(b.Length)) : W.Write(b)
-                    End If
-                Case ColKind.NVarMax, ColKind.VarBinMax
-                    If isNull Then
-                        W.Write(ULong.MaxValue)
-                    Else
-                        Dim b = If(c.Kind = ColKind.NVarMax, Encoding.Unicode.GetBytes(CStr(v)), DirectCast(v, Byte()))
-                        W.Write(CULng(b.Length))
-                        If b.Length > 0 Then W.Write(b.Length) : W.Write(b)
-                        W.Write(0)
                     End If
                 Case ColKind.VarBin
                     If isNull Then
@@ -266,117 +215,31 @@ Public Class TdsReader
         Dim s = Encoding.Unicode.GetString(D, Pos, nChars * 2) : Pos += nChars * 2 : Return s
     End Function
     Public Sub SkipAllHeaders()
-        If D.Length >= 4 Then
-            Dim total = BitConverter.ToInt32(D, 0)
-            If total >= 4 AndAlso total <= D.Length Then Pos = total
-        End If
+        Pos = BitConverter.ToInt32(D, 0)
     End Sub
-    Private Function Plp() As Byte()
-        Dim total = BitConverter.ToUInt64(D, Pos) : Pos += 8
-        If total = ULong.MaxValue Then Return Nothing
-        Dim ms As New MemoryStream()
-        Do
-            Dim n = I32()
-            If n = 0 Then Exit Do
-            ms.Write(D, Pos, n) : Pos += n
-        Loop
-        Return ms.ToArray()
-    End Function
-    Private Function IntOf(b As Byte()) As Object
-        Select Case b.Length
-            Case 1 : Return CInt(b(0))
-            Case 2 : Return CInt(BitConverter.ToInt16(b, 0))
-            Case 4 : Return BitConverter.ToInt32(b, 0)
-            Case Else : Return BitConverter.ToInt64(b, 0)
-        End Select
-    End Function
-    Private Shared Function DateTimeOf(b As Byte()) As Object
-        If b.Length = 4 Then Return New Date(1900, 1, 1).AddDays(BitConverter.ToUInt16(b, 0)).AddMinutes(BitConverter.ToUInt16(b, 2))
-        Return New Date(1900, 1, 1).AddDays(BitConverter.ToInt32(b, 0)).AddTicks(CLng(BitConverter.ToUInt32(b, 4) * 100000L / 3))
-    End Function
-    Private Shared Function DateOf(b As Byte(), off As Integer) As Date
-        Return New Date(1, 1, 1).AddDays(b(off) Or (CInt(b(off + 1)) << 8) Or (CInt(b(off + 2)) << 16))
-    End Function
-    Private Shared Function TimeTicks(b As Byte(), n As Integer, scale As Integer) As Long
-        Dim v As Long = 0
-        For k = n - 1 To 0 Step -1 : v = (v << 8) Or b(k) : Next
-        Return CLng(v * Math.Pow(10, 7 - scale))
-    End Function
-
-    ' Reads TYPE_INFO followed by the value of one RPC parameter. Returns DBNull for NULL.
+    ' Reads TYPE_INFO followed by the value of one RPC parameter (the types Mono's SqlClient sends for the
+    ' program's parameters: int, bit, nvarchar, varchar, image, text). Returns DBNull for NULL.
     Public Function TypedValue() As Object
         Dim t = U8()
         Select Case t
-            Case &H30 : Return CInt(U8())
-            Case &H32 : Return U8() <> 0
-            Case &H34 : Return CInt(BitConverter.ToInt16(Bytes(2), 0))
-            Case &H38 : Return I32()
-            Case &H7F : Return BitConverter.ToInt64(Bytes(8), 0)
-            Case &H3E : Return BitConverter.ToDouble(Bytes(8), 0)
-            Case &H3B : Return CDbl(BitConverter.ToSingle(Bytes(4), 0))
-            Case &H3D : Return DateTimeOf(Bytes(8))
-            Case &H3A : Return DateTimeOf(Bytes(4))
-            Case &H26, &H68, &H6D, &H6F, &H6E, &H24
+            Case &H26, &H68
                 U8()
                 Dim n = U8()
                 If n = 0 Then Return DBNull.Value
-                Dim b = Bytes(n)
-                Select Case t
-                    Case &H26 : Return IntOf(b)
-                    Case &H68 : Return b(0) <> 0
-                    Case &H6D : Return If(n = 4, CDbl(BitConverter.ToSingle(b, 0)), BitConverter.ToDouble(b, 0))
-                    Case &H6F : Return DateTimeOf(b)
-                    Case &H24 : Return New Guid(b)
-                    Case Else
-                        If n = 4 Then Return BitConverter.ToInt32(b, 0) / 10000D
-                        Return ((CLng(BitConverter.ToInt32(b, 0)) << 32) Or BitConverter.ToUInt32(b, 4)) / 10000D
-                End Select
-            Case &H6A, &H6C, &H37, &H3F
-                U8() : U8()
-                Dim scale = U8(), n = U8()
-                If n = 0 Then Return DBNull.Value
-                Dim sign = U8(), mb = Bytes(n - 1)
-                Dim mag = New BigInteger(mb.Concat(New Byte() {0}).ToArray())
-                Dim d = CDec(mag) / CDec(Math.Pow(10, scale))
-                Return If(sign = 0, -d, d)
-            Case &H28
-                Dim n = U8()
-                If n = 0 Then Return DBNull.Value
-                Return DateOf(Bytes(3), 0)
-            Case &H29, &H2A, &H2B
-                Dim scale = U8(), n = U8()
-                If n = 0 Then Return DBNull.Value
-                Dim b = Bytes(n)
-                Dim tl = If(scale <= 2, 3, If(scale <= 4, 4, 5))
-                If t = &H29 Then Return New TimeSpan(TimeTicks(b, tl, scale))
-                Return DateOf(b, tl).AddTicks(TimeTicks(b, tl, scale))
-            Case &HE7, &HEF, &HA7, &HAF, &HA5, &HAD
-                Dim maxLen = U16()
-                Dim enc As Encoding = Nothing
-                If t = &HE7 OrElse t = &HEF Then enc = Encoding.Unicode
-                If t = &HA7 OrElse t = &HAF Then enc = CodePageOf(D, Pos)
-                If enc IsNot Nothing Then Pos += 5
-                Dim b As Byte()
-                If maxLen = &HFFFF Then
-                    b = Plp()
-                Else
-                    Dim n = U16()
-                    b = If(n = &HFFFF, Nothing, Bytes(n))
-                End If
-                If b Is Nothing Then Return DBNull.Value
-                If enc Is Nothing Then Return b
-                Return enc.GetString(b)
-            Case &H22, &H23, &H63
+                If t = &H68 Then Return U8() <> 0
+                Return I32()
+            Case &HE7, &HA7
+                U16() : Pos += 5
+                Dim n = U16()
+                If n = &HFFFF Then Return DBNull.Value
+                Return If(t = &HE7, Encoding.Unicode, Encoding.GetEncoding(1250)).GetString(Bytes(n))
+            Case &H22, &H23
                 I32()
-                Dim enc As Encoding = Nothing
-                If t = &H63 Then enc = Encoding.Unicode
-                If t = &H23 Then enc = CodePageOf(D, Pos)
-                If enc IsNot Nothing Then Pos += 5
+                If t = &H23 Then Pos += 5
                 Dim n = I32()
                 If n = -1 Then Return DBNull.Value
-                Dim b = Bytes(n)
-                If enc Is Nothing Then Return b
-                Return enc.GetString(b)
+                If t = &H22 Then Return Bytes(n)
+                Return Encoding.GetEncoding(1250).GetString(Bytes(n))
             Case Else
                 Throw New NotSupportedException("Parameter type 0x" & t.ToString("X2") & " is not supported by the stand-in")
         End Select

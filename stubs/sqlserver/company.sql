@@ -16,7 +16,7 @@ CREATE TABLE sl_Magazyn (mag_Id integer PRIMARY KEY, mag_Symbol varchar(10), mag
 CREATE TABLE dks_Kasa (ks_Id integer PRIMARY KEY, ks_Symbol varchar(10), ks_Nazwa varchar(100));
 CREATE TABLE gt_Transformacja (tr_Id integer PRIMARY KEY, tr_Nazwa varchar(255));
 CREATE TABLE sl__Slownik (sl_Id integer PRIMARY KEY, sl_Nazwa varchar(255));
-CREATE TABLE uf_Sterownik (ust_Id integer PRIMARY KEY, ust_Nazwa varchar(100), ust_Typ integer);
+CREATE TABLE uf_Sterownik (ust_Id integer PRIMARY KEY, ust_Typ integer);
 CREATE TABLE uf_Urzadzenie (uur_Id integer PRIMARY KEY, uur_Nazwa varchar(100), uur_IdSterownik integer);
 CREATE TABLE uf_Konfiguracja (uko_Id integer PRIMARY KEY, uko_Nazwa varchar(100), uko_Komputer varchar(100), uko_Usunieta boolean NOT NULL DEFAULT false,
   uko_IdUrzadzenie integer);
@@ -34,10 +34,8 @@ CREATE TABLE sl_OddzialKasa (sok_Id integer PRIMARY KEY, sok_IdOddzial integer, 
 CREATE TABLE pd_UzytkownikOddzial (pduo_Id integer PRIMARY KEY, pduo_IdOddzial integer, pduo_IdUzytkownik integer);
 CREATE TABLE adr__Ewid (adr_Id integer PRIMARY KEY, adr_IdObiektu integer, adr_TypAdresu integer, adr_Nazwa varchar(255), adr_NazwaPelna varchar(255));
 CREATE TABLE sl_GrupaUz (ug_Id integer PRIMARY KEY, ug_Nazwa varchar(100));
--- sys.extended_properties and sysobjects of this database
-CREATE TABLE extended_properties (class integer DEFAULT 0, class_desc varchar(60) COLLATE compat.ci, major_id integer DEFAULT 0,
-  minor_id integer DEFAULT 0, name varchar(128) COLLATE compat.ci, value text);
-CREATE VIEW sysobjects AS SELECT coalesce(s.canonical, c.relname)::varchar(128) COLLATE compat.ci AS name, c.oid::integer AS id,
-  (CASE c.relkind WHEN 'v' THEN 'V' ELSE 'U' END)::varchar(2) COLLATE compat.ci AS xtype
+-- sys.extended_properties and sysobjects (user tables) of this database
+CREATE TABLE extended_properties (class_desc varchar(60), name varchar(128), value text);
+CREATE VIEW sysobjects AS SELECT coalesce(s.canonical, c.relname)::varchar(128) AS name, 'U'::varchar(2) COLLATE compat.ci AS xtype
   FROM pg_class c JOIN pg_namespace n ON n.oid = c.relnamespace LEFT JOIN compat.spelling s ON s.lname = c.relname
-  WHERE n.nspname = :'schema' AND c.relkind IN ('r', 'v') AND c.relname NOT IN ('sysobjects', 'extended_properties');
+  WHERE n.nspname = :'schema' AND c.relkind = 'r';

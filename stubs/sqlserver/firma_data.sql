@@ -1,6 +1,6 @@
 -- Stand-in for Microsoft SQL Server: demo data of the company database gt_firma.
-INSERT INTO extended_properties (class, class_desc, name, value) VALUES
-  (0, 'DATABASE', 'inspdm', 'true'), (0, 'DATABASE', 'nazwa', 'Firma Demo sp. z o.o.'), (0, 'DATABASE', 'wer', '6.2.1');
+INSERT INTO extended_properties (class_desc, name, value) VALUES
+  ('DATABASE', 'inspdm', 'true'), ('DATABASE', 'nazwa', 'Firma Demo sp. z o.o.'), ('DATABASE', 'wer', '6.2.1');
 INSERT INTO sl_GrupaUz (ug_Id, ug_Nazwa) VALUES (1, 'Handlowcy'), (2, 'Magazynierzy'), (3, 'Księgowość');
 INSERT INTO sl_Magazyn (mag_Id, mag_Symbol, mag_Nazwa) VALUES (1, 'MAG', 'Magazyn główny'), (2, 'MAG2', 'Magazyn Kraków'),
   (3, 'HURT', 'Magazyn hurtowy'), (4, 'ZWR', 'Magazyn zwrotów');
@@ -35,10 +35,9 @@ INSERT INTO zst_Ewid (zst_Id, zst_Nazwa, zst_Program) VALUES (1, 'Zestawienie sp
   (3, 'Raport kasowy', 3), (4, 'Rejestr VAT', 8), (5, 'Lista płac', 16), (6, 'Kontakty CRM', 32);
 INSERT INTO gt_Transformacja (tr_Id, tr_Nazwa) VALUES (1, 'Eksport do Excela'), (2, 'Wydruk etykiet'), (3, 'Import zamówień');
 INSERT INTO sl__Slownik (sl_Id, sl_Nazwa) VALUES (1, 'Rodzaje kontaktów'), (2, 'Kategorie towarów'), (3, 'Regiony'), (4, 'Przyczyny zwrotów');
-INSERT INTO uf_Sterownik (ust_Id, ust_Nazwa, ust_Typ) VALUES (1, 'Kasa fiskalna Elzab', 1), (2, 'Drukarka fiskalna Posnet', 2),
-  (3, 'Waga elektroniczna', 8), (4, 'Czytnik kodów', 16), (5, 'Terminal płatniczy', 32);
+INSERT INTO uf_Sterownik (ust_Id, ust_Typ) VALUES (1, 1), (2, 2), (3, 8), (5, 32);
 INSERT INTO uf_Urzadzenie (uur_Id, uur_Nazwa, uur_IdSterownik) VALUES (1, 'Elzab Mera', 1), (2, 'Posnet Thermal', 2), (3, 'Posnet Temo', 2),
-  (4, 'Waga CAS', 3), (5, 'Honeywell', 4), (6, 'Ingenico', 5);
+  (4, 'Waga CAS', 3), (6, 'Ingenico', 5);
 INSERT INTO uf_Konfiguracja (uko_Id, uko_Nazwa, uko_Komputer, uko_Usunieta, uko_IdUrzadzenie) VALUES
   (1, 'Drukarka sklep', 'KASA1', false, 2), (2, 'Drukarka biuro', 'BIURO', false, 3), (3, 'Terminal sklep', 'KASA1', false, 6),
   (4, 'Stara drukarka', 'KASA2', true, 2), (5, 'Kasa Mera', 'KASA2', false, 1), (6, 'Waga sklep', 'KASA1', false, 4);
@@ -62,7 +61,5 @@ INSERT INTO sl_Oddzialy (so_Id, so_Symbol, so_Nazwa, so_Opis, so_Aktywny) VALUES
 INSERT INTO sl_OddzialMagazyn (som_Id, som_IdOddzial, som_IdMagazyn) VALUES (1, 1, 1), (2, 1, 3), (3, 2, 2);
 INSERT INTO sl_OddzialKasa (sok_Id, sok_IdOddzial, sok_IdKasa) VALUES (1, 1, 1), (2, 2, 2);
 INSERT INTO pd_UzytkownikOddzial (pduo_Id, pduo_IdOddzial, pduo_IdUzytkownik) VALUES (1, 1, 1), (2, 1, 2), (3, 2, 3), (4, 1, 4);
-INSERT INTO adr__Ewid (adr_Id, adr_IdObiektu, adr_TypAdresu, adr_Nazwa, adr_NazwaPelna) VALUES (1, 1, 16, 'Centrala', 'Centrala'),
-  (2, 2, 16, 'Oddział Kraków', 'Oddział Kraków');
 INSERT INTO ins_ident (ido_Nazwa, ido_Wartosc) VALUES ('pd_UzytkUpraw', 18), ('gr__KonfiguracjaEx', 2), ('sl_Oddzialy', 2), ('sl_GrupaUz', 3),
   ('sl_OddzialMagazyn', 3), ('sl_OddzialKasa', 2), ('pd_UzytkownikOddzial', 4), ('adr__Ewid', 2);

@@ -1,6 +1,6 @@
 -- Stand-in for Microsoft SQL Server: demo data of the template company database gt_wzor.
-INSERT INTO extended_properties (class, class_desc, name, value) VALUES
-  (0, 'DATABASE', 'inspdm', 'true'), (0, 'DATABASE', 'nazwa', 'Firma Wzorcowa'), (0, 'DATABASE', 'wer', '6.2.1');
+INSERT INTO extended_properties (class_desc, name, value) VALUES
+  ('DATABASE', 'inspdm', 'true'), ('DATABASE', 'nazwa', 'Firma Wzorcowa'), ('DATABASE', 'wer', '6.2.1');
 INSERT INTO sl_GrupaUz (ug_Id, ug_Nazwa) VALUES (1, 'Wzorcowa grupa');
 INSERT INTO sl_Magazyn (mag_Id, mag_Symbol, mag_Nazwa) VALUES (1, 'WZ1', 'Magazyn wzorcowy'), (2, 'WZ2', 'Magazyn wzorcowy 2');
 INSERT INTO dks_Kasa (ks_Id, ks_Symbol, ks_Nazwa) VALUES (1, 'KWZ', 'Kasa wzorcowa');
@@ -13,7 +13,7 @@ INSERT INTO pd_UzytkUpraw (uzup_Id, uzup_UzytkId, uzup_UprawId) VALUES (101, 2, 
 INSERT INTO zst_Ewid (zst_Id, zst_Nazwa, zst_Program) VALUES (1, 'Wzorcowe zestawienie', 1), (2, 'Wzorcowy rejestr', 8), (3, 'Wzorcowa lista', 16);
 INSERT INTO gt_Transformacja (tr_Id, tr_Nazwa) VALUES (1, 'Wzorcowy eksport');
 INSERT INTO sl__Slownik (sl_Id, sl_Nazwa) VALUES (1, 'Wzorcowy słownik'), (2, 'Wzorcowe regiony');
-INSERT INTO uf_Sterownik (ust_Id, ust_Nazwa, ust_Typ) VALUES (1, 'Drukarka fiskalna', 2), (2, 'Terminal', 32);
+INSERT INTO uf_Sterownik (ust_Id, ust_Typ) VALUES (1, 2), (2, 32);
 INSERT INTO uf_Urzadzenie (uur_Id, uur_Nazwa, uur_IdSterownik) VALUES (1, 'Drukarka wzorcowa', 1), (2, 'Terminal wzorcowy', 2);
 INSERT INTO uf_Konfiguracja (uko_Id, uko_Nazwa, uko_Komputer, uko_Usunieta, uko_IdUrzadzenie) VALUES (1, 'Wzorcowa drukarka', 'WZOR1', false, 1),
   (2, 'Wzorcowy terminal', 'WZOR1', false, 2);
@@ -34,6 +34,5 @@ INSERT INTO sl_Oddzialy (so_Id, so_Symbol, so_Nazwa, so_Opis, so_Aktywny) VALUES
 INSERT INTO sl_OddzialMagazyn (som_Id, som_IdOddzial, som_IdMagazyn) VALUES (1, 1, 1);
 INSERT INTO sl_OddzialKasa (sok_Id, sok_IdOddzial, sok_IdKasa) VALUES (1, 1, 1);
 INSERT INTO pd_UzytkownikOddzial (pduo_Id, pduo_IdOddzial, pduo_IdUzytkownik) VALUES (1, 1, 2);
-INSERT INTO adr__Ewid (adr_Id, adr_IdObiektu, adr_TypAdresu, adr_Nazwa, adr_NazwaPelna) VALUES (1, 1, 16, 'Centrala wzorcowa', 'Centrala wzorcowa');
 INSERT INTO ins_ident (ido_Nazwa, ido_Wartosc) VALUES ('pd_UzytkUpraw', 105), ('gr__KonfiguracjaEx', 1), ('sl_Oddzialy', 1), ('sl_GrupaUz', 1),
   ('sl_OddzialMagazyn', 1), ('sl_OddzialKasa', 1), ('pd_UzytkownikOddzial', 1), ('adr__Ewid', 1);
