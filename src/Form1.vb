@@ -470,8 +470,10 @@ Partial Public Class Form1
         Dim Koniec As String = "@IdPrac) ORDER BY " & KolumnaSortowania
         If sql_Select(Myconn.SqlConn, True, DtLeft, sqlIn & Koniec, "Błąd odczytu danych " & Czego, Nothing, 1500, {New SqlClient.SqlParameter("@IdPrac", IdPrac)}) AndAlso
            sql_Select(Myconn.SqlConn, True, DtRight, sqlNotIn & Koniec, "Błąd odczytu danych " & Czego, Nothing, 1500, {New SqlClient.SqlParameter("@IdPrac", IdPrac)}) Then
-            DGVdaneLeft.DataSource = DtLeft
-            DGVdaneRight.DataSource = DtRight
+            For Each dgv As DataGridView In {DGVdaneLeft, DGVdaneRight}
+                dgv.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.Fill
+                dgv.DataSource = If(dgv Is DGVdaneLeft, DtLeft, DtRight)
+            Next
         End If
         zapisane = True
     End Sub
@@ -483,7 +485,6 @@ Partial Public Class Form1
         ProfileLoad(sqlObiekty & " WHERE " & KolumnaId & " IN (SELECT pf_idObiektu FROM dbo." & TabelaProfilu & " WHERE pf_idUzytkownika=",
                     sqlObiekty & " WHERE " & KolumnaId & " NOT IN (SELECT pf_idObiektu FROM dbo." & TabelaProfilu & " WHERE pf_idUzytkownika=", "2", Naglowek.ToLower)
         For Each dgv As DataGridView In {DGVdaneLeft, DGVdaneRight}
-            dgv.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.Fill
             dgv.Columns(0).Visible = False
             dgv.Columns(1).HeaderText = Naglowek
         Next
@@ -548,8 +549,8 @@ Partial Public Class Form1
                 DtRight.Columns("uz_Id").SetOrdinal(0)
             End If
             For Each dgv As DataGridView In {DGVdaneLeft, DGVdaneRight}
-                dgv.DataSource = If(dgv Is DGVdaneLeft, DtLeft, DtRight)
                 dgv.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.Fill
+                dgv.DataSource = If(dgv Is DGVdaneLeft, DtLeft, DtRight)
                 dgv.Columns("uz_Id").Visible = False
                 dgv.Columns("uz_Status").Visible = False
                 dgv.Columns("uz_prc").HeaderText = "Pracownik"
