@@ -95,6 +95,14 @@ Public Class MenuTests
     End Sub
 
     <Fact>
+    Public Sub Instrukcja_bez_pliku_obok_programu_nic_nie_pokazuje()
+        Uruchom()
+        CzyscKomunikaty()
+        NaUI(Sub() Kliknij("InstrukcjaObsługiToolStripMenuItem"))
+        Assert.Empty(Komunikaty)
+    End Sub
+
+    <Fact>
     Public Sub O_programie_podaje_nazwe_wersje_i_stan_licencji()
         Uruchom()
         CzyscKomunikaty()
