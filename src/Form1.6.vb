@@ -533,7 +533,7 @@ Partial Public Class Form1
                         PracId = row.Cells("uz_id").Value.ToString.Trim
                         ' Demo mode touches only DemoIdPrac. wolno_uzytkownik is asked on the same
                         ' transaction, so its answer is consistent with the deletes.
-                        If row.Cells("uz_check").Value And (Not Demo Or (Demo And DemoIdPrac.ToString.Trim = PracId)) And wolno_uzytkownik(PracId, TransSql, Nothing) Then
+                        If row.Cells("uz_check").Value AndAlso (Not Demo Or (Demo And DemoIdPrac.ToString.Trim = PracId)) AndAlso wolno_uzytkownik(PracId, TransSql, Nothing) Then
                             .Parameters.Clear()
                             .Parameters.AddWithValue("@PracId", PracId)
                             .CommandText = "DELETE FROM dbo.pd_UzytkUpraw WHERE uzup_UzytkId=@PracId AND uzup_UprawId IN (" & Uprawnienia & ")"

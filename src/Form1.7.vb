@@ -319,10 +319,9 @@ Partial Public Class Form1
                     ss1.Refresh()
                     Application.DoEvents()
                     Uzytkownik_id = gv2.Cells("uz_id").Value.ToString.Trim
-                    ' VB And does not short-circuit, so wolno_uzytkownik is called for every row,
-                    ' checked or not, inside transaction t. In demo mode only the demo employee
-                    ' can be changed.
-                    If gv2.Cells("uz_check").Value And ((Not Demo) Or (Demo And DemoIdPrac.ToString.Trim = Uzytkownik_id)) And wolno_uzytkownik(Uzytkownik_id, t, Nothing) Then
+                    ' wolno_uzytkownik is asked, inside transaction t, only for checked rows that
+                    ' may be written. In demo mode only the demo employee can be changed.
+                    If gv2.Cells("uz_check").Value AndAlso ((Not Demo) Or (Demo And DemoIdPrac.ToString.Trim = Uzytkownik_id)) AndAlso wolno_uzytkownik(Uzytkownik_id, t, Nothing) Then
                         'Wyszukuje użytkownik nie posiadające wybranych uprawnień
                         S = "SELECT upr_id FROM dbo.pd_Uprawnienie LEFT JOIN dbo.pd_UzytkUpraw ON (upr_id=uzup_UprawId and uzup_UzytkId=" & Uzytkownik_id & ") WHERE ISNULL (uzup_UprawId,-1)<0 AND upr_id IN (" & LeftU & ")"
                         'pobieram je do datatable

@@ -72,12 +72,9 @@ Public Module Wspolne_RALSAZA
         End Try
     End Function
 
-    ' Rezerwuje count kolejnych id tabeli w ins_ident i zwraca pierwsze; 0 przy błędzie.
+    ' Rezerwuje count kolejnych id tabeli w ins_ident i zwraca pierwsze; 0 przy błędzie lub gdy nie ma czego rezerwować.
     Public Function tbl_insIdent_max_id(conn As SqlConnection, table As String, count As Integer, Optional trans As SqlTransaction = Nothing) As Integer
-        If count < 1 Then
-            blad("Błędna liczba identyfikatorów do zarezerwowania dla tabeli " & table)
-            Return 0
-        End If
+        If count < 1 Then Return 0
         Try
             If conn.State <> ConnectionState.Open Then conn.Open()
             Using cmd As New SqlCommand("UPDATE dbo.ins_ident SET ido_Wartosc=ido_Wartosc+@ile WHERE ido_Nazwa=@tbl", conn, trans)

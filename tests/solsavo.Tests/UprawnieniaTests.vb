@@ -45,10 +45,14 @@ Public Class UprawnieniaTests
                  Kliknij("bt_I_ZbiorczeUpr")
                  Zaznacz(Form1.DtLeft, "uz_check", upr.ToArray())
                  Zaznacz(Form1.DtRight, "uz_check", 2)
+                 CzyscKomunikaty()
+                 Kliknij("bt_Lok")
                  Kliknij("bt_Lok")
              End Sub)
-        Assert.Equal(upr, IdsZBazy("SELECT DISTINCT uzup_UprawId FROM dbo.pd_UzytkUpraw WHERE uzup_UzytkId=2 AND uzup_UprawId IN (" & String.Join(",", upr) & ")"))
+        Assert.Empty(Komunikaty)
+        Assert.Equal(upr, IdsZBazy("SELECT uzup_UprawId FROM dbo.pd_UzytkUpraw WHERE uzup_UzytkId=2 AND uzup_UprawId IN (" & String.Join(",", upr) & ")"))
         NaUI(Sub() Kliknij("bt_Zabierz"))
+        Assert.Empty(Komunikaty)
         Assert.Empty(Lista("SELECT uzup_Id FROM dbo.pd_UzytkUpraw WHERE uzup_UzytkId=2 AND uzup_UprawId IN (" & String.Join(",", upr) & ")"))
     End Sub
 
