@@ -64,10 +64,12 @@ Partial Public Class Form1
             'odczyt pracownikow.
             Uzytk = load_prac_dt("Nie ma co zapisać....", WybPrac.danePrac, True, opcje = opcjeEnum.KopiowanieUstawien)
 
-            If Uzytk Is Nothing = False Then
+            If Uzytk Is Nothing = False AndAlso cmb_Pracownik.SelectedIndex >= 0 Then
                 WybPrac.danePrac.DataSource = Uzytk
 
                 WybPrac.ShowDialog(Me)
+                ' Cancelling the dialog writes nothing and shows no "Zapisane" tip.
+                If WybPrac.anuluj Then GoTo wyjscie
 
                 pg1.Value = 0
                 pg1.Visible = True
@@ -92,10 +94,6 @@ Partial Public Class Form1
                     System.Windows.Forms.Application.DoEvents()
                 Next
             End If
-            ' Cancelling the dialog clears wynikineg, so the "Zapisane" tip is not shown.
-            If WybPrac.anuluj Then
-                wynikineg = False
-            End If
         Else
             ' The object path needs a source item chosen in the combo.
             If cmb_Pracownik.SelectedIndex < 0 Then
@@ -104,10 +102,10 @@ Partial Public Class Form1
             End If
 
             Dim Wiersz As DataRow = Nothing
-            ' Every "SELECT " in the query gets an unchecked bit column mbx_check, which becomes
+            ' Every "SELECT " in the query gets an unchecked bit column uz_check, which becomes
             ' column 0. The query therefore needs exactly one SELECT, and mgx_id must come next
             ' with the name after it, because the grid setup below relies on that column order.
-            If sql_Select(Myconn.SqlConn, True, Uzytk, SQLPoz(ModId).Replace("SELECT ", "SELECT cast (0 as bit) as mbx_check,"), "Błąd odczytu danych z bazy SQL.", Nothing, 1500, Nothing) Then
+            If sql_Select(Myconn.SqlConn, True, Uzytk, SQLPoz(ModId).Replace("SELECT ", "SELECT cast (0 as bit) as uz_check,"), "Błąd odczytu danych z bazy SQL.", Nothing, 1500, Nothing) Then
                 WybPrac.Text = "Profile GT - Wybierz " + MgxStr(ModId).Replace("Kasa", "Kasę")
                 WybPrac.Label1.Text = "Wybierz " + MgxStr(ModId).Replace("Kasa", "Kasę")
                 For Each UzWiersz In Uzytk.Rows
@@ -139,6 +137,7 @@ Partial Public Class Form1
                 End If
 
                 WybPrac.ShowDialog(Me)
+                If WybPrac.anuluj Then GoTo wyjscie
                 pg1.Value = 0
                 pg1.Visible = True
                 ss1.Refresh()
@@ -146,7 +145,7 @@ Partial Public Class Form1
                 xx = 0
                 a_ilewierszy = Uzytk.Rows.Count
                 For Each UzWiersz In Uzytk.Rows
-                    If UzWiersz("mbx_check") Then
+                    If UzWiersz("uz_check") Then
                         wyniki = True
                         If zapisz_profil_pozycja(UzWiersz("mgx_id").ToString()) = False Then
                             wynikineg = False

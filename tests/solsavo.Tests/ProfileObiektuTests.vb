@@ -38,23 +38,33 @@ Public Class ProfileObiektuTests
     Public Sub Kopiuj_zapisuje_tych_samych_pracownikow_dla_zaznaczonych_obiektow()
         Uruchom()
         Dim zrodlo, cel As Integer
-        NaOkno(Of WybierzPrac)(Sub(f)
-                                   Dim dt = CType(f.danePrac.DataSource, DataTable)
-                                   dt.Rows(0)("mbx_check") = True
-                                   cel = CInt(dt.Rows(0)("mgx_id"))
-                                   f.bt_ok.PerformClick()
-                               End Sub)
+        ' The target row is ticked by a double click on its name, as a user ticks it.
+        Dim wybor = Sub(anuluj As Boolean) NaOkno(Of WybierzPrac)(Sub(f)
+                                                                      Dim dt = CType(f.danePrac.DataSource, DataTable)
+                                                                      Dim wiersz = dt.Rows.IndexOf(dt.Select("mgx_id=" & cel)(0))
+                                                                      GetType(DataGridView).GetMethod("OnCellDoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(f.danePrac, {New DataGridViewCellEventArgs(2, wiersz)})
+                                                                      Call If(anuluj, f.bt_anuluj, f.bt_ok).PerformClick()
+                                                                  End Sub)
         NaUI(Sub()
                  Kliknij("bt_U_Magazyn")
                  zrodlo = CInt(Form1.DtMgx.Rows(1)("mgx_id"))
+                 cel = CInt(Form1.DtMgx.Rows(0)("mgx_id"))
+             End Sub)
+        Wykonaj("DELETE FROM dbo.sl_MagazynProfil WHERE pf_idUzytkownika=2 AND pf_idObiektu=" & cel)
+        NaUI(Sub()
                  WybierzObiekt(zrodlo)
                  If Not Ids(Form1.DtLeft).Contains(2) Then
                      ZaznaczWiersze(Pole(Of DataGridView)("DGVdaneRight"), 2)
                      Kliknij("bt_DodajProfilowanie")
                  End If
+                 wybor(True)
                  Kliknij("bt_kopiuj")
              End Sub)
-        Assert.NotEqual(zrodlo, cel)
+        Assert.DoesNotContain(2, IdsZBazy("SELECT pf_idUzytkownika FROM dbo.sl_MagazynProfil WHERE pf_idObiektu=" & cel))
+        NaUI(Sub()
+                 wybor(False)
+                 Kliknij("bt_kopiuj")
+             End Sub)
         Assert.Contains(2, IdsZBazy("SELECT pf_idUzytkownika FROM dbo.sl_MagazynProfil WHERE pf_idObiektu=" & cel))
     End Sub
 End Class
