@@ -242,7 +242,11 @@ Partial Public Class Form1
     ''' opcje decides whether this click saves a profile, copies settings or grants permissions.
     ''' </summary>
     Private Sub bt_ok_Click(sender As Object, e As EventArgs) Handles bt_Lok.Click
-
+        ' The *Obj modes (above 100) open with no object chosen: as on the employee's side, nothing to save.
+        If opcje > 100 AndAlso cmb_Pracownik.SelectedIndex < 0 Then
+            tipshow(bt_Lok, "Nie ma co zapisać....")
+            Exit Sub
+        End If
         Select Case opcje
             Case opcjeEnum.ZestawieniaUsr
                 zapisz_profil("zst_EwidProfil")

@@ -530,24 +530,20 @@ Partial Public Class Form1
     ''' </summary>
     Private Sub profile_user_db(ByVal n As Byte)
         Dim IdObj As Integer = -1
-        Dim Kolumny As String = "U.uz_Id, CASE WHEN U.uz_Status=0 THEN '--- '+U.uz_Nazwisko+' '+U.uz_Imie ELSE U.uz_Nazwisko+' '+U.uz_Imie END as uz_prc, U.uz_Status FROM dbo.pd_Uzytkownik U "
+        Dim Kolumny As String = "U.uz_Id, CASE WHEN U.uz_Status=0 THEN '--- '+U.uz_Nazwisko+' '+U.uz_Imie ELSE U.uz_Nazwisko+' '+U.uz_Imie END as uz_prc, U.uz_Status"
         Dim sqlIn, sqlNotIn As String
         pracIdx = cmb_Pracownik.SelectedIndex
         If pracIdx >= 0 Then IdObj = CInt(DtMgx.Rows(pracIdx)("mgx_id"))
         If n = 7 Then
-            sqlIn = "SELECT P.ukp_Domyslna as uko_D, " & Kolumny & "INNER JOIN dbo.uf_KonfiguracjaProfil P ON P.ukp_UzytkId=U.uz_Id AND P.ukp_KonfiguracjaId=@IdObj"
-            sqlNotIn = "SELECT CAST (0 as bit) as uko_D, " & Kolumny & "WHERE U.uz_Id NOT IN (SELECT ukp_UzytkId FROM dbo.uf_KonfiguracjaProfil WHERE ukp_KonfiguracjaId=@IdObj)"
+            sqlIn = "SELECT " & Kolumny & ", P.ukp_Domyslna as uko_D FROM dbo.pd_Uzytkownik U INNER JOIN dbo.uf_KonfiguracjaProfil P ON P.ukp_UzytkId=U.uz_Id AND P.ukp_KonfiguracjaId=@IdObj"
+            sqlNotIn = "SELECT " & Kolumny & ", CAST (0 as bit) as uko_D FROM dbo.pd_Uzytkownik U WHERE U.uz_Id NOT IN (SELECT ukp_UzytkId FROM dbo.uf_KonfiguracjaProfil WHERE ukp_KonfiguracjaId=@IdObj)"
         Else
-            sqlIn = "SELECT " & Kolumny & "WHERE U.uz_Id IN (SELECT pf_idUzytkownika FROM dbo." & TblDB(n) & " WHERE pf_idObiektu=@IdObj)"
-            sqlNotIn = "SELECT " & Kolumny & "WHERE U.uz_Id NOT IN (SELECT pf_idUzytkownika FROM dbo." & TblDB(n) & " WHERE pf_idObiektu=@IdObj)"
+            sqlIn = "SELECT " & Kolumny & " FROM dbo.pd_Uzytkownik U WHERE U.uz_Id IN (SELECT pf_idUzytkownika FROM dbo." & TblDB(n) & " WHERE pf_idObiektu=@IdObj)"
+            sqlNotIn = "SELECT " & Kolumny & " FROM dbo.pd_Uzytkownik U WHERE U.uz_Id NOT IN (SELECT pf_idUzytkownika FROM dbo." & TblDB(n) & " WHERE pf_idObiektu=@IdObj)"
         End If
         If sql_Select(Myconn.SqlConn, True, DtLeft, sqlIn & " ORDER BY uz_Status, uz_prc", "Błąd odczytu danych pracowników.", Nothing, 1500, {New SqlClient.SqlParameter("@IdObj", IdObj)}) AndAlso
            sql_Select(Myconn.SqlConn, True, DtRight, sqlNotIn & " ORDER BY uz_Status, uz_prc", "Błąd odczytu danych pracowników.", Nothing, 1500, {New SqlClient.SqlParameter("@IdObj", IdObj)}) Then
-            ' The id must be column 0: the move buttons and the save read it from there.
-            If n = 7 Then
-                DtLeft.Columns("uz_Id").SetOrdinal(0)
-                DtRight.Columns("uz_Id").SetOrdinal(0)
-            End If
+            ' The id is column 0 and the name column 1: the move buttons and the save read and sort by them.
             For Each dgv As DataGridView In {DGVdaneLeft, DGVdaneRight}
                 dgv.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.Fill
                 dgv.DataSource = If(dgv Is DGVdaneLeft, DtLeft, DtRight)

@@ -18,6 +18,7 @@ Public Class ProfileObiektuTests
         Dim inni As List(Of Integer) = Nothing
         NaUI(Sub()
                  Kliknij(przycisk)
+                 Kliknij("bt_Lok")
                  obiekt = CInt(Form1.DtMgx.Rows(0)("mgx_id"))
                  WybierzObiekt(obiekt)
                  If Ids(Form1.DtLeft).Contains(2) Then
