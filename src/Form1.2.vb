@@ -148,7 +148,7 @@ Partial Public Class Form1
                 ' keep their earlier values.
                 Try
                     cmbMKasa.CzyscWybor()
-                    cmbMKasa.WybierzOpcjeID(CInt(DtCus.Rows(0).Item("uz_idKasy")))
+                    cmbMKasa.WybierzOpcjeID(If(IsDBNull(DtCus.Rows(0).Item("uz_idKasy")), 0, CInt(DtCus.Rows(0).Item("uz_idKasy"))))
                     cmbMmagazyn.WybierzOpcjeID(CInt(DtCus.Rows(0).Item("IdMag")))
                     cmbMGrupaUzytk.WybierzOpcjeID(CInt(DtCus.Rows(0).Item("IdGrp")))
                     lb_ZmianaKasy.Text = "Upr. Zmiana Kasy: " & If(CBool(DtCus.Rows(0).Item("ZmKas")), "TAK", "NIE")

@@ -265,8 +265,11 @@ wyjscie:
             DGVid.Add(w_data.Cells(0).Value)
         Next
         Dim DefftL As String
+        Dim DefftR As String
         DefftL = DtLeft.DefaultView.RowFilter
+        DefftR = DtRight.DefaultView.RowFilter
         DtLeft.DefaultView.RowFilter = ""
+        DtRight.DefaultView.RowFilter = ""
         For Each rowid In DGVid
             For Each w_data As DataRow In DtLeft.Rows
                 If w_data.Item(0) = rowid Then
@@ -291,6 +294,7 @@ wyjscie:
         Next
         dtlQ.Dispose()
         DtLeft.DefaultView.RowFilter = DefftL
+        DtRight.DefaultView.RowFilter = DefftR
         DtLeft.PrimaryKey = Nothing
         If String.IsNullOrEmpty(lastorder) = False Then
             If lastcolOrder <> SortOrder.None Then

@@ -162,7 +162,7 @@ Partial Public Class Form1
         bt_right_filtr_ok.ImageIndex = 16
         tx_right_filtr.Text = ""
         right_filtr_f8 = ""
-        ustaw_filtr()
+        ustaw2_filtr()
 
         tx_right_filtr.Focus()
     End Sub

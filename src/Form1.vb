@@ -588,7 +588,7 @@ Partial Public Class Form1
     End Sub
 
     ''' <summary>
-    ''' The employee status filter (lk_FiltrPrac) of the employee lists.
+    ''' The employee status filter (lk_FiltrPrac) of the employee lists and of the "Pracownik" combo.
     ''' </summary>
     Private Sub cmbMprac_Zmiana()
         Dim Filtr As String = ""
@@ -597,6 +597,10 @@ Partial Public Class Form1
         For Each dt As DataTable In {DtLeft, DtRight}
             If dt IsNot Nothing AndAlso dt.Columns.Contains("uz_Status") Then dt.DefaultView.RowFilter = Filtr
         Next
+        ' On the employee's side the "Pracownik" combo lists the employees of that status; the chosen one stays when listed.
+        If opcje < 100 AndAlso opcje <> opcjeEnum.KopiowanieUstawien AndAlso opcje <> opcjeEnum.ZbiorczeUprawnienia Then
+            load_cmb_mgx_pracownicy(If(cmb_Pracownik.SelectedIndex < 0, -9898, CInt(DtPracownicy.Rows(cmb_Pracownik.SelectedIndex)("uz_id"))), False)
+        End If
     End Sub
 #End Region
 

@@ -116,21 +116,20 @@ Public Module Wspolne_RALSAZA
         MessageBox.Show(t, TytulDomyslny, MessageBoxButtons.OK, MessageBoxIcon.Information)
     End Sub
 
-    ' Podpowiedź pod kontrolką na sekundy; blad=True: ikona Error i tytuł "Uwaga".
-    Public Sub TipShowUni(ctl As Control, tip As ToolTip, tekst As String, Optional blad As Boolean = False, Optional sekundy As Decimal = 1.5D)
+    ' Podpowiedź pod kontrolką na sekundy; balon=True: w dymku.
+    Public Sub TipShowUni(ctl As Control, tip As ToolTip, tekst As String, Optional balon As Boolean = False, Optional sekundy As Decimal = 1.5D)
         If ctl Is Nothing OrElse tip Is Nothing Then Return
         Try
-            tip.ToolTipIcon = If(blad, ToolTipIcon.Error, ToolTipIcon.None)
-            tip.ToolTipTitle = If(blad, "Uwaga", "")
+            tip.IsBalloon = balon
             tip.Show(If(tekst, ""), ctl, 0, ctl.Height, If(sekundy > 0, CInt(sekundy * 1000), 1500))
         Catch
         End Try
     End Sub
 
     ' Jak wyżej, na wspólnym ToolTipie modułu.
-    Public Sub TipShowUni(ctl As Control, tekst As String, Optional blad As Boolean = False, Optional sekundy As Decimal = 1.5D)
+    Public Sub TipShowUni(ctl As Control, tekst As String, Optional balon As Boolean = False, Optional sekundy As Decimal = 1.5D)
         If tipUni Is Nothing Then tipUni = New ToolTip
-        TipShowUni(ctl, tipUni, tekst, blad, sekundy)
+        TipShowUni(ctl, tipUni, tekst, balon, sekundy)
     End Sub
 
     ' n razy vbCrLf.

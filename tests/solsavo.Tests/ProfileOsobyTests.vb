@@ -87,7 +87,27 @@ Public Class ProfileOsobyTests
         NaUI(Sub()
                  Kliknij("bt_O_Zestwienia")
                  WybierzPracownika(2)
+                 Okno.cmbMprac.Menu.Items.Cast(Of ToolStripItem).First(Function(i) Equals(i.Tag, 1)).PerformClick()
+                 Assert.DoesNotContain(6, Ids(Form1.DtPracownicy))
+                 Assert.Equal(2, CInt(Form1.DtPracownicy.Rows(Okno.cmb_Pracownik.SelectedIndex)("uz_id")))
+                 Okno.cmbMprac.Menu.Items.Cast(Of ToolStripItem).First(Function(i) Equals(i.Tag, -1)).PerformClick()
                  Kliknij("bt_DodajProfilowanieWszystkie")
+                 ' Report 1 is only "Sub": with "Sub" and "Rachm." unticked on the right it moves there hidden.
+                 Okno.ch2_Sub.Checked = False
+                 Okno.ch2_Rach.Checked = False
+                 ZaznaczWiersze(Pole(Of DataGridView)("DGVdaneLeft"), 1)
+                 Kliknij("bt_UsunProfilowanie")
+                 Assert.Equal({1}, Ids(Form1.DtRight))
+                 Assert.Empty(Form1.DtRight.DefaultView)
+                 Okno.ch2_Sub.Checked = True
+                 Okno.ch2_Rach.Checked = True
+                 Kliknij("FiltrujF8ToolStripMenuItem")
+                 Okno.tx_right_filtr.Text = "brak takiej nazwy"
+                 Okno.bt_right_filtr_ok.PerformClick()
+                 Assert.Empty(Form1.DtRight.DefaultView)
+                 Kliknij("SzukajF7ToolStripMenuItem")
+                 Assert.Equal({1}, Ids(Form1.DtRight, True))
+                 Okno.bt_right_filtr_cancel.PerformClick()
                  For Each ch In {Okno.ch_Sub, Okno.ch_Rew, Okno.ch_Rach, Okno.ch_Grat, Okno.ch_mGrat}
                      ch.Checked = False
                  Next

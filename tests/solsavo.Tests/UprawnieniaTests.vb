@@ -7,6 +7,12 @@ Public Class UprawnieniaTests
         Dim upr, magazyn As Integer
         NaUI(Sub()
                  Kliknij("bt_I_Upraw")
+                 ' Nowak has a default register and warehouse and may change the register; Zając has none of them.
+                 WybierzPracownika(3)
+                 WybierzPracownika(6)
+                 Assert.Equal(0, Okno.cmbMKasa.WybraneId)
+                 Assert.True(Okno.cmbMmagazyn.WybranaOpcjaDowolny)
+                 Assert.EndsWith("NIE", Okno.lb_ZmianaKasy.Text)
                  WybierzPracownika(2)
                  Okno.cmbMupraw.Menu.Items.Cast(Of ToolStripItem).First(Function(i) Equals(i.Tag, 2)).PerformClick()
                  Assert.All(Form1.DtLeft.DefaultView.Cast(Of DataRowView), Sub(w) Assert.False(CBool(w("uz_check"))))
