@@ -261,6 +261,7 @@ Partial Public Class Form1
     Private Function WybierzBazeGlowna() As Boolean
         Dim BazaWzorcowa As StructBazaSQL_NonCOM = MyConn2
         Dim fm_WybSQL As New fm_WybierzBazeSQL
+        fm_WybSQL.tx_info.Text = "Wybierz bazę danych, na której będzie pracował program"
         Myconn = If(Myconn, New StructBazaSQL_NonCOM)
         MyConn2 = Myconn
         fm_WybSQL.ShowDialog(Me)

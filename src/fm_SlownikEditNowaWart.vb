@@ -3,7 +3,7 @@ Public Class fm_SlownikEditNowaWart
     ''' Callers read this after the dialog closes. Escape also sets it, because the form's
     ''' CancelButton routes to bt_Anuluj.
     ''' </summary>
-    Public bAnulowano As Boolean = False
+    Public bAnulowano As Boolean = True
 
     Private Sub bt_zapisz_Click(sender As Object, e As System.EventArgs) Handles bt_zapisz.Click
         ' A hidden symbol field is not required.

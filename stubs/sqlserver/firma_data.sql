@@ -26,7 +26,7 @@ INSERT INTO pd_Uprawnienie (upr_Id, upr_Modul, upr_Nazwa, upr_Program) VALUES
   (3002, 'Kadry', 'Umowy pracowników', 20),
   (4001, 'Gestor', 'Kontakty z klientami', 32);
 INSERT INTO pd_UzytkUpraw (uzup_Id, uzup_UzytkId, uzup_UprawId) VALUES
-  (1, 2, 1001), (2, 2, 1002), (3, 2, 1025), (4, 2, 1100), (5, 2, 1001), (6, 2, 1025),
+  (1, 2, 1001), (2, 2, 1002), (3, 2, 1025), (4, 2, 1100),
   (7, 3, 1001), (8, 3, 1026), (9, 3, 1219), (10, 3, 1026),
   (11, 4, 2001), (12, 4, 2002), (13, 4, 3001),
   (14, 5, 1100), (15, 5, 1219), (16, 5, 4001), (17, 5, 4001),
