@@ -1,5 +1,5 @@
 Public Class WybierzPrac
-    Public anuluj As Boolean = False
+    Public anuluj As Boolean = True
     Private Sub bt_ok_Click(sender As Object, e As EventArgs) Handles bt_ok.Click
         anuluj = False
         Close()

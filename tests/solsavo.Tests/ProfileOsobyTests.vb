@@ -50,10 +50,11 @@ Public Class ProfileOsobyTests
     Public Sub Kopiuj_dla_innych_pracownikow_zapisuje_ten_sam_profil()
         Uruchom()
         Wykonaj("DELETE FROM dbo.dks_KasaProfil WHERE pf_idUzytkownika=3; INSERT INTO dbo.dks_KasaProfil (pf_idObiektu, pf_idUzytkownika) VALUES (2, 3)")
-        Dim wybor = Sub(anuluj As Boolean) NaOkno(Of WybierzPrac)(Sub(f)
-                                                                      Zaznacz(CType(f.danePrac.DataSource, DataTable), "uz_check", 3)
-                                                                      Call If(anuluj, f.bt_anuluj, f.bt_ok).PerformClick()
-                                                                  End Sub)
+        ' Nothing closes the window with no button, as its close box does.
+        Dim wybor = Sub(anuluj As Boolean?) NaOkno(Of WybierzPrac)(Sub(f)
+                                                                       Zaznacz(CType(f.danePrac.DataSource, DataTable), "uz_check", 3)
+                                                                       If anuluj Is Nothing Then f.Close() Else Call If(anuluj.Value, f.bt_anuluj, f.bt_ok).PerformClick()
+                                                                   End Sub)
         Dim lewa As List(Of Integer) = Nothing
         Try
             Form1.Demo = False
@@ -68,6 +69,8 @@ Public Class ProfileOsobyTests
                      Kliknij("bt_DodajProfilowanieWszystkie")
                      lewa = Ids(Form1.DtLeft)
                      wybor(True)
+                     Kliknij("bt_kopiuj")
+                     wybor(Nothing)
                      Kliknij("bt_kopiuj")
                  End Sub)
             Assert.Equal({2}, IdsZBazy("SELECT pf_idObiektu FROM dbo.dks_KasaProfil WHERE pf_idUzytkownika=3"))
