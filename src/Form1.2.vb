@@ -280,10 +280,11 @@ Partial Public Class Form1
             ' Nothing, because Trim is called on it.
             If Not String.IsNullOrEmpty(left_filtr_f8.Trim) AndAlso (opcje = opcjeEnum.ZbiorczeUprawnienia Or opcje = opcjeEnum.ZestawieniaUsr Or opcje = opcjeEnum.UprawnieniaPracownika) Then
                 If Not String.IsNullOrEmpty(filtr) Then filtr_dod = "(" & filtr & ") AND "
-                ' Quotes and percent signs are stripped so the search text cannot end the Like
-                ' literal early. For example, with Sub and Rach checked and text "ab", the filter
-                ' is "(zst_sub='Sub' or zst_rach='Rach') AND Zst_Nazwa Like '%ab%'".
-                filtr = filtr_dod & "Zst_Nazwa Like '%" & left_filtr_f8.Trim.Replace("'", "").Replace("%", "") & "%'"
+                ' Quotes, percent signs, asterisks and brackets are stripped so the search text
+                ' cannot end the Like literal early or make the pattern invalid. For example, with
+                ' Sub and Rach checked and text "ab", the filter is
+                ' "(zst_sub='Sub' or zst_rach='Rach') AND Zst_Nazwa Like '%ab%'".
+                filtr = filtr_dod & "Zst_Nazwa Like '%" & left_filtr_f8.Trim.Replace("'", "").Replace("%", "").Replace("*", "").Replace("[", "").Replace("]", "") & "%'"
             End If
 
             ' When no type box is checked and there is no name text, "1=0" makes the view show no
@@ -326,7 +327,7 @@ Partial Public Class Form1
             ' not be Nothing.
             If Not String.IsNullOrEmpty(right_filtr_f8.Trim) AndAlso (opcje = opcjeEnum.ZestawieniaUsr) Then
                 If Not String.IsNullOrEmpty(filtr) Then filtr_dod = "(" & filtr & ") AND "
-                filtr = filtr_dod & IIf(filtr.Length > 0, "Zst_Nazwa Like '%" & right_filtr_f8.Trim.Replace("'", "").Replace("%", "") & "%'", "Zst_Nazwa Like '%" & right_filtr_f8.Trim.Replace("'", "").Replace("%", "") & "%'")
+                filtr = filtr_dod & IIf(filtr.Length > 0, "Zst_Nazwa Like '%" & right_filtr_f8.Trim.Replace("'", "").Replace("%", "").Replace("*", "").Replace("[", "").Replace("]", "") & "%'", "Zst_Nazwa Like '%" & right_filtr_f8.Trim.Replace("'", "").Replace("%", "").Replace("*", "").Replace("[", "").Replace("]", "") & "%'")
             End If
             If filtr = "" Then filtr = "1=0"
 

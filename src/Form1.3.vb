@@ -178,8 +178,8 @@ wyjscie:
         End If
         Dim lastorder As String
         Dim lastcolOrder As SortOrder
-        ' The sort of the left grid is remembered here and reapplied to the right grid after the
-        ' tables are rebuilt.
+        ' The sort of the left grid is remembered here and reapplied to it after the tables are
+        ' rebuilt.
         If DGVdaneLeft.SortedColumn Is Nothing Then
             lastorder = ""
             lastcolOrder = SortOrder.None
@@ -237,7 +237,7 @@ wyjscie:
                 ' The saved column name may no longer exist in this grid. Any exception is ignored
                 ' and the grid stays unsorted.
                 Try
-                    DGVdaneRight.Sort(DGVdaneRight.Columns.Item(lastorder), If(lastcolOrder = SortOrder.Ascending, System.ComponentModel.ListSortDirection.Ascending, System.ComponentModel.ListSortDirection.Descending))
+                    DGVdaneLeft.Sort(DGVdaneLeft.Columns.Item(lastorder), If(lastcolOrder = SortOrder.Ascending, System.ComponentModel.ListSortDirection.Ascending, System.ComponentModel.ListSortDirection.Descending))
                 Catch ex As Exception
 
                 End Try

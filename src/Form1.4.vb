@@ -234,12 +234,14 @@ Partial Public Class Form1
                 '###############################################################################################################
                 '##### Usuwam blokady z użytkownika żródłoweo oraz docelowego                      #############################
                 '###############################################################################################################
-                x_rez = sql_Exec(x_Conn_2, True, "DELETE FROM dbo.ins_blokada WHERE obid=" & IdPracWzr_Str & " AND obtype = 165 And obextra = 0", "Błąd kasowania blokady użytkownika źródłowego", x_Trans_2, Nothing, 1500)
+                ' Both locks are released whatever happened above (And evaluates both sides); an
+                ' earlier failure still rolls x_ADO_Trans back.
+                x_rez = sql_Exec(x_Conn_2, True, "DELETE FROM dbo.ins_blokada WHERE obid=" & IdPracWzr_Str & " AND obtype = 165 And obextra = 0", "Błąd kasowania blokady użytkownika źródłowego", x_Trans_2, Nothing, 1500) And x_rez
                 ' The delete matches the obid, obtype and obextra values used when the lock was
                 ' inserted.
-                x_rez = sql_Exec(Myconn.SqlConn, True, "DELETE FROM dbo.ins_blokada WHERE obid=" & IdPracDst_Str & " AND obtype = 165 And obextra = 0", "Błąd kasowania blokady użytkownika docelowego", x_ADO_Trans, Nothing, 1500)
+                x_rez = sql_Exec(Myconn.SqlConn, True, "DELETE FROM dbo.ins_blokada WHERE obid=" & IdPracDst_Str & " AND obtype = 165 And obextra = 0", "Błąd kasowania blokady użytkownika docelowego", x_ADO_Trans, Nothing, 1500) And x_rez
 
-                ' Only the result of the last lock release decides between commit and rollback of
+                ' Every step and both lock releases decide between commit and rollback of
                 ' x_ADO_Trans.
                 If x_rez Then
                     x_ADO_Trans.Commit()
@@ -249,6 +251,9 @@ Partial Public Class Form1
 
             Catch ex As Exception
                 If x_ADO_Trans IsNot Nothing Then x_ADO_Trans.Rollback()
+                ' The source lock of a separate database is outside x_ADO_Trans, so the rollback
+                ' does not release it.
+                If ZewnetrznaDB AndAlso x_Conn_2 IsNot Nothing Then sql_Exec(x_Conn_2, True, "DELETE FROM dbo.ins_blokada WHERE obid=" & IdPracWzr_Str & " AND obtype = 165 And obextra = 0", "Błąd kasowania blokady użytkownika źródłowego", Nothing, Nothing, 1500)
                 blad("Błąd zapisu danych uprawnień.", ex, Nothing, Nothing)
                 x_rez = False
             End Try

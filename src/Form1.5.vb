@@ -64,10 +64,10 @@ Partial Public Class Form1
                     wynik = sql_Select(Sqlconnn, wynik, DtKonfUsr, "SELECT * FROM [dbo].[gr__Konfiguracja] WHERE cg_User=" & IDPracWzrStr, "Błąd odczytu danych z bazy SQL.")
                     If wynik = True Then
                         ' This guards the fixed seven-column INSERT below against a different
-                        ' table layout in the source database.
+                        ' table layout in the source database: the whole copy is rolled back.
                         If DtKonfUsr.Columns.Count <> 7 Then
                             blad("Zmieniła sie struktura bazy danych, proszę zaktualizować program")
-                            wynik = True
+                            wynik = False
                         Else
                             Sql = "INSERT INTO [dbo].[gr__Konfiguracja] (cg_Section,cg_User,cg_Version,cg_BinListInfo,cg_BinColumns,cg_BinTables,cg_BinVisibility)" & " VALUES (@cgSec,@cgUsr,@cgVer,@cgLI,@cgBC,@cgBT,@cgBV)"
                             For Each rekord As DataRow In DtKonfUsr.Rows
@@ -113,7 +113,7 @@ Partial Public Class Form1
                         ' This is the same layout guard, for the five columns in the INSERT below.
                         If DtKonfUsr.Columns.Count <> 5 Then
                             blad("Zmieniła sie struktura bazy danych, proszę zaktualizować program")
-                            wynik = True
+                            wynik = False
                         Else
                             Sql = "INSERT INTO [dbo].[vw__Konfiguracja] (vwcg_Section,vwcg_User,vwcg_Service,vwcg_Data,vwcg_FiltersData)" & " VALUES (@vgSec,@vgUsr,@vgSrv,@vgDt,@vgFDt)"
                             For Each rekord As DataRow In DtKonfUsr.Rows
@@ -153,7 +153,7 @@ Partial Public Class Form1
                                 ' below.
                                 If DtKonfUsr.Columns.Count <> 10 Then
                                     blad("Zmieniła sie struktura bazy danych, proszę zaktualizować program")
-                                    wynik = True
+                                    wynik = False
                                 Else
 
                                     Sql = "INSERT INTO [dbo].[gr__KonfiguracjaEx] (cge_Section,cge_User,cge_Service,cge_Version,cge_BinListInfo,cge_BinColumns,cge_BinTables,cge_BinVisibility,cge_Sql,cge_LastUpdateVersion)" & " VALUES (@cgeSec,@cgeUsr,@cgeSrv,@cgeVer,@cgeLI,@cgeBC,@cgeBT,@cgeBV,@cgeSQ,@cgeLUV)"

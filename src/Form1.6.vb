@@ -95,6 +95,7 @@ Partial Public Class Form1
                         Timer_InfoFiskalna.Enabled = True
                     Else
                         TransSql.Rollback()
+                        PoprawnyZapis = False
                     End If
                 Else
                     TransSql.Commit()
@@ -112,7 +113,7 @@ Partial Public Class Form1
         DtLeft.DefaultView.RowFilter = zachowaj_filtr
         zapisz_profil_pozycja = PoprawnyZapis
 
-        ' The tip and the zapisane flag are set only when no exception occurred.
+        ' The tip and the zapisane flag are set only when the save was committed.
         If PoprawnyZapis Then
             tipshow(bt_Lok, "Zapisane....")
             zapisane = True
@@ -533,7 +534,7 @@ Partial Public Class Form1
                         PracId = row.Cells("uz_id").Value.ToString.Trim
                         ' Demo mode touches only DemoIdPrac. wolno_uzytkownik is asked on the same
                         ' transaction, so its answer is consistent with the deletes.
-                        If row.Cells("uz_check").Value AndAlso (Not Demo Or (Demo And DemoIdPrac.ToString.Trim = PracId)) AndAlso wolno_uzytkownik(PracId, TransSql, Nothing) Then
+                        If Uprawnienia.Length > 0 AndAlso row.Cells("uz_check").Value AndAlso (Not Demo Or (Demo And DemoIdPrac.ToString.Trim = PracId)) AndAlso wolno_uzytkownik(PracId, TransSql, Nothing) Then
                             .Parameters.Clear()
                             .Parameters.AddWithValue("@PracId", PracId)
                             .CommandText = "DELETE FROM dbo.pd_UzytkUpraw WHERE uzup_UzytkId=@PracId AND uzup_UprawId IN (" & Uprawnienia & ")"
@@ -541,18 +542,18 @@ Partial Public Class Form1
                         End If
                         x = x + 1
                     Next
-                    Zatwierdz = True
                     pg1.Value = 100
                     ss1.Refresh()
                     Application.DoEvents()
                     TransSql.Commit()
+                    Zatwierdz = True
                 End With
 
             Catch ex As Exception
                 blad("Błąd usuwania uprawnień", ex, Nothing, Nothing)
 
             End Try
-            ' Rollback happens only when Commit was not reached, and any error from it is ignored.
+            ' Rollback happens only when Commit did not succeed, and any error from it is ignored.
             If Zatwierdz = False Then
                 Try
                     If Not TransSql Is Nothing Then TransSql.Rollback()

@@ -321,7 +321,7 @@ Partial Public Class Form1
                     Uzytkownik_id = gv2.Cells("uz_id").Value.ToString.Trim
                     ' wolno_uzytkownik is asked, inside transaction t, only for checked rows that
                     ' may be written. In demo mode only the demo employee can be changed.
-                    If gv2.Cells("uz_check").Value AndAlso ((Not Demo) Or (Demo And DemoIdPrac.ToString.Trim = Uzytkownik_id)) AndAlso wolno_uzytkownik(Uzytkownik_id, t, Nothing) Then
+                    If LeftU.Length > 0 AndAlso gv2.Cells("uz_check").Value AndAlso ((Not Demo) Or (Demo And DemoIdPrac.ToString.Trim = Uzytkownik_id)) AndAlso wolno_uzytkownik(Uzytkownik_id, t, Nothing) Then
                         'Wyszukuje użytkownik nie posiadające wybranych uprawnień
                         S = "SELECT upr_id FROM dbo.pd_Uprawnienie LEFT JOIN dbo.pd_UzytkUpraw ON (upr_id=uzup_UprawId and uzup_UzytkId=" & Uzytkownik_id & ") WHERE ISNULL (uzup_UprawId,-1)<0 AND upr_id IN (" & LeftU & ")"
                         'pobieram je do datatable
@@ -345,23 +345,23 @@ Partial Public Class Form1
                     End If
                     iTmp = iTmp + 1
                 Next
-                OK = True
                 pg1.Value = 100
                 ss1.Refresh()
                 Application.DoEvents()
                 ' The commit happens only after every user has been processed. Any exception
-                ' before this leaves OK False, and the whole batch is rolled back below.
+                ' before or in it leaves OK False, and the whole batch is rolled back below.
                 t.Commit()
+                OK = True
 
 
             Catch ex As Exception
                 blad("Błąd dodawania uprawnień", ex, Nothing, Nothing)
             End Try
             If Not OK Then
+                DtRight.DefaultView.RowFilter = RightTxt
+                DtLeft.DefaultView.RowFilter = LeftTxt
                 Try
                     If Not t Is Nothing Then t.Rollback()
-                    DtRight.DefaultView.RowFilter = RightTxt
-                    DtLeft.DefaultView.RowFilter = LeftTxt
                 Catch ex As Exception
                 End Try
             Else

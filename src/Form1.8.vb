@@ -491,6 +491,8 @@ Partial Public Class Form1
         ' combo uninitialised and the employee list and callback untouched.
         If rez AndAlso cmbMGrupaUzytk.Init(lk_GrupaPrac, False, "", True, "(brak)", False) Then
             rez = cmbMGrupaUzytk.Dodaj(DtGrupaUzytk, "ug_Id", "ug_Nazwa", 0, "ug_Nazwa")
+        Else
+            rez = False
         End If
         If rez Then load_cmb_mgx_pracownicy(-9898, False)
         ' ZmianaDefMagKasa is registered again after every re-initialisation so that changing the

@@ -292,11 +292,11 @@ Partial Public Class Form1
                 komenda.Parameters.AddWithValue("@uz_id", Wybrany_Uz_id)
 
                 komenda.ExecuteNonQuery()
-                ' Set only after every statement has succeeded. While it is False, the branch
-                ' below rolls the transaction back.
-                test = True
                 Me.Refresh()
                 Transakcjacommit.Commit()
+                ' Set only after every statement and the commit have succeeded. While it is
+                ' False, the branch below rolls the transaction back.
+                test = True
 
             Catch ex As Exception
                 blad("Błąd zmiany uprawnień", ex, Nothing, Nothing)

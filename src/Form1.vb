@@ -233,6 +233,7 @@ Partial Public Class Form1
     ''' </summary>
     Private Function PolaczMyconn() As Boolean
         Dim DtPodmioty As New DataTable
+        Myconn?.SqlConn?.Close()
         Myconn = New StructBazaSQL_NonCOM With {.SqlSrv = konf.SqlSrv, .SqlLogin = konf.SqlLogin, .SqlHaslo = konf.SqlHaslo, .WinAuth = konf.WinAuth, .SqlBaza = konf.SqlBaza}
         If String.IsNullOrEmpty(konf.SqlSrv) OrElse String.IsNullOrEmpty(konf.SqlBaza) Then Return False
         If Not fm_WybierzBazeSQL.GTPodmiotList(False, konf.SqlSrv, konf.SqlLogin, konf.SqlHaslo, konf.WinAuth, True, DtPodmioty, pg1, lb_status, ss1, Me, True) Then Return False

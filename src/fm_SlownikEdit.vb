@@ -247,15 +247,20 @@ Public Class fm_SlownikEdit
                       MsgBoxStyle.Question Or MsgBoxStyle.YesNo, "Pytanie") = MsgBoxResult.Yes Then
                 If iJakiSlownik = 1 Then ' odldanie nazwy z ewidencji
                     ' The branch's address row and link rows are deleted before the branch row, so
-                    ' the branch row is deleted last.
+                    ' the branch row is deleted last, in one transaction: a branch that cannot be
+                    ' deleted keeps them.
                     sSQL = "DELETE FROM dbo.adr__Ewid WHERE adr_TypAdresu=16 AND adr_IdObiektu=" & iIdWart.ToString & NewLine(1) &
                             "DELETE FROM [dbo].[sl_OddzialMagazyn] WHERE [som_IdOddzial]=" & iIdWart.ToString & NewLine(1) &
                             "DELETE FROM [dbo].[sl_OddzialKasa] WHERE [sok_IdOddzial]=" & iIdWart.ToString & NewLine(1) &
                             "DELETE FROM [dbo].[pd_UzytkownikOddzial] WHERE [pduo_IdOddzial]=" & iIdWart.ToString & NewLine(1)
                 End If
                 sSQL &= "DELETE FROM dbo." & sTblSQL & " WHERE " & sColId & "=" & iIdWart.ToString
-                If sql_Exec(Form1.Myconn.SqlConn, True, sSQL, "Błąd usuwania wartości") Then
+                Dim trans As SqlTransaction = Form1.Myconn.SqlConn.BeginTransaction
+                If sql_Exec(Form1.Myconn.SqlConn, True, sSQL, "Błąd usuwania wartości", trans) Then
+                    trans.Commit()
                     ReloadSlownik()
+                Else
+                    trans.Rollback()
                 End If
             End If
         Else

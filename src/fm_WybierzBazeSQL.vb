@@ -19,6 +19,7 @@ Public Class fm_WybierzBazeSQL
     End Sub
 
     Private Sub bt_OK_Click(sender As Object, e As EventArgs) Handles bt_OK.Click
+        Dim StareSqlConn As SqlConnection = Form1.MyConn2?.SqlConn
         Try
             ' Rows are read by the combo box index, so DTPodmioty and cmb_BazaInsert must keep the
             ' same order. With nothing selected, SelectedIndex is -1, Rows(-1) throws, and the
@@ -31,9 +32,10 @@ Public Class fm_WybierzBazeSQL
             Form1.MyConn2.SqlConn = New System.Data.SqlClient.SqlConnection("server=" & NameConnStr(tx_SrvSQL.Text) & ";" & IIf(ch_SrvWinAuth.Checked, "Integrated Security=SSPI", "uid=" & NameConnStr(tx_SrvLogin.Text) & ";pwd=" & NameConnStr(tx_SrvHaslo.Text)) & ";Connection Timeout=60;database=master")
             Form1.MyConn2.SqlConn.Open()
             ' pd_licEmail holds the SQL database name that GTPodmiotList stores for each row. If
-            ' ChangeDatabase throws, SqlConn has already been replaced but bWynik and InitOK stay
-            ' False.
+            ' ChangeDatabase throws, the new connection is closed, the old one is put back and
+            ' bWynik and InitOK stay False.
             Form1.MyConn2.SqlConn.ChangeDatabase(DTPodmioty.Rows(cmb_BazaInsert.SelectedIndex).Item("pd_licEmail"))
+            If StareSqlConn IsNot Nothing Then StareSqlConn.Close()
             bWynik = True
 
             Form1.MyConn2.SqlBaza = DTPodmioty.Rows(cmb_BazaInsert.SelectedIndex).Item("pd_licEmail")
@@ -49,6 +51,7 @@ Public Class fm_WybierzBazeSQL
             Form1.MyConn2.InitOK = True
 
         Catch ex As Exception
+            If Form1.MyConn2?.SqlConn IsNot StareSqlConn Then Form1.MyConn2.SqlConn.Dispose() : Form1.MyConn2.SqlConn = StareSqlConn
             blad("~Błąd uzyskania połaczenia z bazą danych.", ex, Nothing, Nothing)
             Return
         End Try
@@ -111,12 +114,12 @@ Public Class fm_WybierzBazeSQL
             If DTInfo.Rows.Count = 1 Then
                 wersjasqltxt = DTInfo.Rows(0).Item("wersjatxt").ToString.Split(CChar(vbLf))(0).Replace(vbCr, "").Replace(vbLf, "") + "  Service Pack: " + DTInfo.Rows(0).Item("sp") + "  wersja: " + DTInfo.Rows(0).Item("wersja")
                 ' The first four characters of productversion become a Decimal, with the dot
-                ' turned into a comma for parsing. Under a culture whose decimal separator is a
-                ' comma, "10.50.1600.1" gives "10,5", which is 10.5, and "9.00.5000" gives 9,
-                ' which is rejected.
+                ' turned into a comma and parsed as Polish, whose decimal separator is a comma:
+                ' "10.50.1600.1" gives "10,5", which is 10.5, and "9.00.5000" gives 9, which is
+                ' rejected.
                 Dim WersjaTmp As String = Strings.Left(DTInfo.Rows(0).Item("numer"), 4).Replace(".", ",")
 
-                If IsNumeric(WersjaTmp) AndAlso Decimal.TryParse(WersjaTmp, wersjaSQL) Then
+                If IsNumeric(WersjaTmp) AndAlso Decimal.TryParse(WersjaTmp, Globalization.NumberStyles.Number, Globalization.CultureInfo.GetCultureInfo("pl-PL"), wersjaSQL) Then
                     If wersjaSQL < 10 Then
                         If PokazBlad Then
                             blad("Program nie obsługuje wersji SQL niższej niż 2008", Nothing, Nothing, Nothing)
@@ -221,8 +224,8 @@ Public Class fm_WybierzBazeSQL
                     System.Windows.Forms.Application.DoEvents()
                     IntIndex += 1
                     ' A new connection is opened for each database. Databases that cannot be
-                    ' opened throw, and the empty catch below skips them.
-                    Dim mcnConnect As New SqlConnection("server=" & NameConnStr(sqlNazwa) & ";" & IIf(sqlWinAuth, "Integrated Security=SSPI", "uid=" & NameConnStr(sqlLogin) & ";pwd=" & NameConnStr(sqlHaslo)) & ";Connection Timeout=60;database=master")
+                    ' opened throw, and the empty catch below skips them; Using closes it then too.
+                    Using mcnConnect As New SqlConnection("server=" & NameConnStr(sqlNazwa) & ";" & IIf(sqlWinAuth, "Integrated Security=SSPI", "uid=" & NameConnStr(sqlLogin) & ";pwd=" & NameConnStr(sqlHaslo)) & ";Connection Timeout=60;database=master")
                     mcnConnect.Open()
                     mcnConnect.ChangeDatabase(DTRow2(0).ToString)
                     If sql_Select(mcnConnect, True, DTInfo, sqlComm, Nothing, Nothing, 60, Nothing) = True Then
@@ -254,6 +257,7 @@ Public Class fm_WybierzBazeSQL
                     mcnConnect.Close()
                     System.Data.SqlClient.SqlConnection.ClearPool(mcnConnect)
                     mcnConnect.Dispose()
+                    End Using
                 End If
             Catch ex As Exception
             End Try

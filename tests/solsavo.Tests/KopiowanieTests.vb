@@ -30,6 +30,20 @@ Public Class KopiowanieTests
         Next
         Assert.Equal(IdsZBazy("SELECT ukp_KonfiguracjaId FROM dbo.uf_KonfiguracjaProfil WHERE ukp_UzytkId=3"), IdsZBazy("SELECT ukp_KonfiguracjaId FROM dbo.uf_KonfiguracjaProfil WHERE ukp_UzytkId=4"))
         Assert.Empty(Lista("SELECT obid FROM dbo.ins_blokada"))
+
+        ' A failed step (ins_ident behind pd_UzytkUpraw, so the new id is taken) rolls the whole
+        ' permission copy back, and both locks are released.
+        Dim przed = IdsZBazy("SELECT uzup_Id FROM dbo.pd_UzytkUpraw WHERE uzup_UzytkId=5")
+        Wykonaj("UPDATE dbo.ins_ident SET ido_Wartosc=0 WHERE ido_Nazwa='pd_UzytkUpraw'")
+        Try
+            Form1.Demo = False
+            NaUI(Sub() Kopiuj(2, {0}, 5))
+        Finally
+            Form1.Demo = True
+            Wykonaj("UPDATE dbo.ins_ident SET ido_Wartosc=(SELECT MAX(uzup_Id) FROM dbo.pd_UzytkUpraw) WHERE ido_Nazwa='pd_UzytkUpraw'")
+        End Try
+        Assert.Equal(przed, IdsZBazy("SELECT uzup_Id FROM dbo.pd_UzytkUpraw WHERE uzup_UzytkId=5"))
+        Assert.Empty(Lista("SELECT obid FROM dbo.ins_blokada"))
     End Sub
 
     <Fact>
@@ -76,9 +90,27 @@ Public Class KopiowanieTests
                      Zaznacz(CType(Pole(Of DataGridView)("DGVdaneLeft").DataSource, DataTable), "uz_check", 0, 1)
                      Zaznacz(Form1.DtPrcCpy, "uz_check", 2)
                      Kliknij("bt_Lok")
-                     Okno.ch_SQLSrc.Checked = False
                  End Sub)
+            ' A source table of another layout stops the copy: employee 2 keeps all his lists.
+            Dim listy = Function() Lista("SELECT cg_Section FROM dbo.gr__Konfiguracja WHERE cg_User=2").Concat(Lista("SELECT vwcg_Section FROM dbo.vw__Konfiguracja WHERE vwcg_User=2")).Concat(Lista("SELECT cge_Section FROM dbo.gr__KonfiguracjaEx WHERE cge_User=2")).ToList()
+            For Each tabela In {"gr__Konfiguracja", "vw__Konfiguracja", "gr__KonfiguracjaEx"}
+                Dim przed = listy()
+                CzyscKomunikaty()
+                Wykonaj("ALTER TABLE dbo." & tabela & " ADD test_Kolumna int", "GT_WZOR")
+                Try
+                    NaUI(Sub()
+                             Zaznacz(CType(Pole(Of DataGridView)("DGVdaneLeft").DataSource, DataTable), "uz_check", 1)
+                             Zaznacz(Form1.DtPrcCpy, "uz_check", 2)
+                             Kliknij("bt_Lok")
+                         End Sub)
+                Finally
+                    Wykonaj("ALTER TABLE dbo." & tabela & " DROP COLUMN test_Kolumna", "GT_WZOR")
+                End Try
+                Assert.Contains("Zmieniła sie struktura bazy danych, proszę zaktualizować program", Komunikaty)
+                Assert.Equal(przed, listy())
+            Next
         Finally
+            NaUI(Sub() Okno.ch_SQLSrc.Checked = False)
             Form1.WersjaDoPisania = False
             Form1.Demo = True
         End Try

@@ -49,6 +49,8 @@ Public Class MenuTests
     Public Sub Slownik_dodaje_edytuje_i_usuwa(menu As String, tabela As String, kolumna As String)
         Uruchom()
         Dim odmowa As Boolean
+        Dim linki = Function() Lista("SELECT som_Id FROM dbo.sl_OddzialMagazyn WHERE som_IdOddzial=2").Concat(Lista("SELECT pduo_Id FROM dbo.pd_UzytkownikOddzial WHERE pduo_IdOddzial=2")).ToList()
+        Dim przed As List(Of String) = Nothing, po As List(Of String) = Nothing
         NaOkno(Of fm_SlownikEdit)(Sub(f)
                                       NaOkno(Of fm_SlownikEditNowaWart)(Sub(n)
                                                                             n.tx_Symbol.Text = ""
@@ -72,10 +74,27 @@ Public Class MenuTests
                                       f.DVGrid.ClearSelection()
                                       zmieniona.Selected = True
                                       f.bt_usun.PerformClick()
+                                      If menu = "mnu_sl_Oddzial" Then
+                                          ' A branch still used elsewhere is not deleted, and keeps its links.
+                                          przed = linki()
+                                          Wykonaj("CREATE TABLE dbo.test_Dokument (dok_IdOddzial int REFERENCES dbo.sl_Oddzialy (so_Id)); INSERT INTO dbo.test_Dokument (dok_IdOddzial) VALUES (2)")
+                                          Try
+                                              f.DVGrid.ClearSelection()
+                                              f.DVGrid.Rows.Cast(Of DataGridViewRow).First(Function(w) CInt(w.Cells("so_Id").Value) = 2).Selected = True
+                                              f.bt_usun.PerformClick()
+                                          Finally
+                                              Wykonaj("DROP TABLE dbo.test_Dokument")
+                                          End Try
+                                          po = linki()
+                                      End If
                                       f.bt_exit.PerformClick()
                                   End Sub)
         NaUI(Sub() Kliknij(menu))
         Assert.Equal(menu = "mnu_sl_Oddzial", odmowa)
+        If menu = "mnu_sl_Oddzial" Then
+            Assert.NotEmpty(przed)
+            Assert.Equal(przed, po)
+        End If
         Assert.Empty(Lista("SELECT " & kolumna & " FROM dbo." & tabela & " WHERE " & kolumna & " IN ('Nowa pozycja','Zmieniona pozycja')"))
     End Sub
 

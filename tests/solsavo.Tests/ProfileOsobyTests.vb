@@ -121,6 +121,10 @@ Public Class ProfileOsobyTests
                  Okno.tx_left_filtr.Text = nazwa.Substring(1, 3).ToLower
                  Okno.bt_left_filtr_ok.PerformClick()
                  Assert.All(Form1.DtLeft.DefaultView.Cast(Of DataRowView), Sub(w) Assert.Contains(nazwa.Substring(1, 3).ToUpper, w("Zst_Nazwa").ToString.ToUpper))
+                 ' An asterisk or a bracket in the text makes no invalid pattern.
+                 Okno.tx_left_filtr.Text = nazwa.Substring(1, 1) & "*[" & nazwa.Substring(2, 2)
+                 Okno.bt_left_filtr_ok.PerformClick()
+                 Assert.All(Form1.DtLeft.DefaultView.Cast(Of DataRowView), Sub(w) Assert.Contains(nazwa.Substring(1, 3).ToUpper, w("Zst_Nazwa").ToString.ToUpper))
                  For Each ch In {Okno.ch_Sub, Okno.ch_Rew, Okno.ch_Rach, Okno.ch_Grat, Okno.ch_mGrat}
                      ch.Checked = True
                  Next
