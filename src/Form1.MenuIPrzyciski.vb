@@ -1,4 +1,3 @@
-Imports Wspolne_RALSAZA
 Imports RALSAZALicenseOffline
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form

@@ -1,6 +1,4 @@
 Imports SqlTransaction = System.Data.SqlClient.SqlTransaction
-Imports Wspolne_RALSAZA
-Imports solsavo.GlobalConst.UkladKontrolek
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 

@@ -1,7 +1,3 @@
-Imports DbManLib.DbManager
-Imports DbManLib.DbManager.StructDBMan
-
-
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
 

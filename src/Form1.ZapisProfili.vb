@@ -1,5 +1,4 @@
 Imports System.Data.SqlClient
-Imports Wspolne_RALSAZA
 
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
