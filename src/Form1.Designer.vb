@@ -36,7 +36,7 @@ Partial Class Form1
         Me.MenuOsoba_KopiowanieUstawienPracowników = New System.Windows.Forms.ToolStripMenuItem()
         Me.MenuOsoba_ZbiorczeUprawnienia = New System.Windows.Forms.ToolStripMenuItem()
         Me.MenuOsoba_UprawnieniaPracownika = New System.Windows.Forms.ToolStripMenuItem()
-        Me.ĄdzanieOdObiektuToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.ZarządzanieOdStronyObiektuToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.ProfilowanieZestawienToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.ProfilowanieMagazynowToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.ProfilowanieMagazynowMMToolStripMenuItem1 = New System.Windows.Forms.ToolStripMenuItem()
@@ -258,7 +258,7 @@ Partial Class Form1
         '
         'MenuStrip1
         '
-        Me.MenuStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.DaneToolStripMenuItem, Me.ToolStripMenuItem1, Me.ĄdzanieOdObiektuToolStripMenuItem, Me.PomocToolStripMenuItem})
+        Me.MenuStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.DaneToolStripMenuItem, Me.ToolStripMenuItem1, Me.ZarządzanieOdStronyObiektuToolStripMenuItem, Me.PomocToolStripMenuItem})
         Me.MenuStrip1.Location = New System.Drawing.Point(0, 0)
         Me.MenuStrip1.Name = "MenuStrip1"
         Me.MenuStrip1.Size = New System.Drawing.Size(1088, 24)
@@ -418,12 +418,12 @@ Partial Class Form1
         Me.MenuOsoba_UprawnieniaPracownika.Size = New System.Drawing.Size(341, 22)
         Me.MenuOsoba_UprawnieniaPracownika.Text = "Uprawnienia &pracownika"
         '
-        'ĄdzanieOdObiektuToolStripMenuItem
+        'ZarządzanieOdStronyObiektuToolStripMenuItem
         '
-        Me.ĄdzanieOdObiektuToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ProfilowanieZestawienToolStripMenuItem, Me.ProfilowanieMagazynowToolStripMenuItem, Me.ProfilowanieMagazynowMMToolStripMenuItem1, Me.ProfilowanieKasToolStripMenuItem, Me.ProfilowanieKasTransferówToolStripMenuItem, Me.ProfilowanieiPodglądówF9ToolStripMenuItem, Me.ProfilowanieSlownikowToolStripMenuItem, Me.ProfilowanieUrządzeńfiskalnychToolStripMenuItem})
-        Me.ĄdzanieOdObiektuToolStripMenuItem.Name = "ĄdzanieOdObiektuToolStripMenuItem"
-        Me.ĄdzanieOdObiektuToolStripMenuItem.Size = New System.Drawing.Size(177, 20)
-        Me.ĄdzanieOdObiektuToolStripMenuItem.Text = "Zarządzanie od strony &obiektu"
+        Me.ZarządzanieOdStronyObiektuToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ProfilowanieZestawienToolStripMenuItem, Me.ProfilowanieMagazynowToolStripMenuItem, Me.ProfilowanieMagazynowMMToolStripMenuItem1, Me.ProfilowanieKasToolStripMenuItem, Me.ProfilowanieKasTransferówToolStripMenuItem, Me.ProfilowanieiPodglądówF9ToolStripMenuItem, Me.ProfilowanieSlownikowToolStripMenuItem, Me.ProfilowanieUrządzeńfiskalnychToolStripMenuItem})
+        Me.ZarządzanieOdStronyObiektuToolStripMenuItem.Name = "ZarządzanieOdStronyObiektuToolStripMenuItem"
+        Me.ZarządzanieOdStronyObiektuToolStripMenuItem.Size = New System.Drawing.Size(177, 20)
+        Me.ZarządzanieOdStronyObiektuToolStripMenuItem.Text = "Zarządzanie od strony &obiektu"
         '
         'ProfilowanieZestawienToolStripMenuItem
         '

@@ -479,7 +479,7 @@ Partial Public Class Form1
     Private Sub ProfilowanieMagazynówDlaDokumentówMMToolStripMenuItem1_Click(sender As Object, e As EventArgs) Handles ProfilowanieMagazynowMMToolStripMenuItem1.Click
         bt_U_MagazynMM_Click(bt_U_MagazynMM, Nothing)
     End Sub
-    Private Sub ProfilowanieUrzadzeńfiskalnychToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles MenuOsoba_ProfilowanieUrzadzeńfiskalnych.Click
+    Private Sub MenuOsoba_ProfilowanieUrzadzeńfiskalnych_Click(sender As Object, e As EventArgs) Handles MenuOsoba_ProfilowanieUrzadzeńfiskalnych.Click
         bt_O_Fiskalne_Click(bt_O_Fiskalne, Nothing)
     End Sub
 
@@ -534,7 +534,7 @@ Partial Public Class Form1
 
     End Sub
 
-    Private Sub dane_right_CellContentClick(sender As Object, e As DataGridViewCellEventArgs) Handles DGVdaneRight.CellDoubleClick
+    Private Sub dane_right_CellDoubleClick(sender As Object, e As DataGridViewCellEventArgs) Handles DGVdaneRight.CellDoubleClick
         If e.ColumnIndex >= 0 AndAlso e.RowIndex >= 0 Then
             ' Values 1 to 16 of opcjaTbc add a profile on double-click, and values 17 to 19 toggle
             ' the row's check.
@@ -550,7 +550,7 @@ Partial Public Class Form1
         End If
     End Sub
 
-    Private Sub dane_left_CellContentClick_1(sender As Object, e As DataGridViewCellEventArgs) Handles DGVdaneLeft.CellDoubleClick
+    Private Sub dane_left_CellDoubleClick(sender As Object, e As DataGridViewCellEventArgs) Handles DGVdaneLeft.CellDoubleClick
         If e.ColumnIndex >= 0 AndAlso e.RowIndex >= 0 Then
             ' Values 1 to 16 of opcjaTbc remove a profile on double-click, and values 17 to 19
             ' toggle the row's check.

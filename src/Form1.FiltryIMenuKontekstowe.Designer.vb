@@ -22,7 +22,7 @@ Partial Class Form1
     Friend WithEvents bt_right_filtr_cancel As System.Windows.Forms.Button
     Friend WithEvents bt_left_filtr_ok As System.Windows.Forms.Button
     Friend WithEvents bt_right_filtr_ok As System.Windows.Forms.Button
-    Friend WithEvents ĄdzanieOdObiektuToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ZarządzanieOdStronyObiektuToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ProfilowanieZestawienToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ProfilowanieMagazynowToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ProfilowanieMagazynowMMToolStripMenuItem1 As System.Windows.Forms.ToolStripMenuItem

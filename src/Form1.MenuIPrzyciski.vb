@@ -31,7 +31,7 @@ Partial Public Class Form1
         lb_opis.Text = "Profilowanie " & NewLine(1) & "Urządzeń Fiskalnych/Terminali"
 
         ' Called directly because the button is otherwise placed only on a panel Resize.
-        LPanelFill_Down_Paint(Nothing, Nothing)
+        LPanelFill_Down2_ZAPISZ_Resize(Nothing, Nothing)
         LinkiPracownik(True, True, False)
     End Sub
 
@@ -239,7 +239,7 @@ Partial Public Class Form1
         End If
 
         LPanelFill_Down2_InfoFiskalna.Visible = False
-        ' opcjaTbc must be set before the MN_ routine runs, because LPanelFill_Down_Paint reads it
+        ' opcjaTbc must be set before the MN_ routine runs, because LPanelFill_Down2_ZAPISZ_Resize reads it
         ' when that routine positions the save button.
         opcjaTbc = WybranaOpcja
 
@@ -396,7 +396,7 @@ Partial Public Class Form1
 
 #Region "Wygod"
 
-    Private Sub RPanelFill_Down_Paint(ByVal sender As Object, ByVal e As EventArgs) Handles RPanelFill_Down.Resize
+    Private Sub RPanelFill_Down_Resize(ByVal sender As Object, ByVal e As EventArgs) Handles RPanelFill_Down.Resize
         If RPanelFill_Down.Visible Then
             ' (Width - bt_Rend.Width) / 2 is a Double and is narrowed to Integer with
             ' round-half-to-even. For example, 101 / 2 = 50.5 becomes 50.
@@ -404,7 +404,7 @@ Partial Public Class Form1
         End If
     End Sub
 
-    Private Sub LPanelFill_Down_Paint(ByVal sender As Object, ByVal e As EventArgs) Handles LPanelFill_Down2_ZAPISZ.Resize
+    Private Sub LPanelFill_Down2_ZAPISZ_Resize(ByVal sender As Object, ByVal e As EventArgs) Handles LPanelFill_Down2_ZAPISZ.Resize
         ' And binds tighter than Or, so this reads (1..16) Or 18: the save button is centred for
         ' options 1 to 16 and 18, and placed at a fixed fraction of the panel width for 0, 17 and
         ' 19.

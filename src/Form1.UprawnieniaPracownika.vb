@@ -57,7 +57,7 @@ Partial Public Class Form1
     ''' is never reset here, so it must be zeroed before the timer is enabled again. Otherwise the
     ''' count runs past 10 and the panel is never hidden.
     ''' </summary>
-    Private Sub Timer1_Tick(sender As Object, e As EventArgs) Handles Timer_InfoFiskalna.Tick
+    Private Sub Timer_InfoFiskalna_Tick(sender As Object, e As EventArgs) Handles Timer_InfoFiskalna.Tick
         FiskalnaTicks += 1
         If (FiskalnaTicks = 10) Then
             Me.LPanelFill_Down2_InfoFiskalna.Visible = False
@@ -99,7 +99,7 @@ Partial Public Class Form1
         Wspolne_RALSAZA.kopiuj_grid_do_schowka(Me.DGVdaneRight, False)
     End Sub
 
-    Private Sub UprawnieniaPracownikaToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles MenuOsoba_UprawnieniaPracownika.Click
+    Private Sub MenuOsoba_UprawnieniaPracownika_Click(sender As Object, e As EventArgs) Handles MenuOsoba_UprawnieniaPracownika.Click
         bt_I_Upraw_Click(bt_I_Upraw, Nothing)
     End Sub
     Private Sub MN_Uprawnienia()
@@ -178,7 +178,7 @@ Partial Public Class Form1
 
         Me.reload_uprawnienia()
 
-        LPanelFill_Down_Paint(Nothing, Nothing)
+        LPanelFill_Down2_ZAPISZ_Resize(Nothing, Nothing)
 
     End Sub
     Private Sub zapisz_uprawnienia()
@@ -452,10 +452,9 @@ Partial Public Class Form1
 
     End Sub
     ''' <summary>
-    ''' Despite its name, this handles CellValueChanged. Only uz_check edits in permissions mode,
-    ''' after loading has finished, mark the form as unsaved.
+    ''' Only uz_check edits in permissions mode, after loading has finished, mark the form as unsaved.
     ''' </summary>
-    Private Sub dane_left_CellContentClick(sender As Object, e As DataGridViewCellEventArgs) Handles DGVdaneLeft.CellValueChanged
+    Private Sub dane_left_CellValueChanged(sender As Object, e As DataGridViewCellEventArgs) Handles DGVdaneLeft.CellValueChanged
         If opcje = Form1.opcjeEnum.UprawnieniaPracownika And Form1.loaded = True Then
             If e.ColumnIndex = Me.DGVdaneLeft.Columns("uz_check").Index Then
                 zapisane = False

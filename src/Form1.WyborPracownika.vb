@@ -93,9 +93,9 @@ Partial Public Class Form1
             If cmb_Pracownik2.Width < 291 Then
                 cmb_Pracownik2.DropDownWidth = 291
             End If
-            ' The paint handler is called directly with Nothing for both arguments, so it must not
+            ' The resize handler is called directly with Nothing for both arguments, so it must not
             ' use sender or e.
-            LPanelFill_Down_Paint(Nothing, Nothing)
+            LPanelFill_Down2_ZAPISZ_Resize(Nothing, Nothing)
         End If
     End Sub
 
@@ -103,7 +103,7 @@ Partial Public Class Form1
 
 #Region "changes"
 
-    Private Sub mgx_combo2_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cmb_Pracownik2.SelectedIndexChanged
+    Private Sub cmb_Pracownik2_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cmb_Pracownik2.SelectedIndexChanged
         If opcje = opcjeEnum.KopiowanieUstawien Then
             DtPrcCpy = load_prac_dt("Nie wybrano pracownika....", DGVdaneRight, True, True)
         End If
@@ -159,7 +159,7 @@ Partial Public Class Form1
         End If
     End Sub
 
-    Private Sub mgx_combo_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cmb_Pracownik.SelectedIndexChanged
+    Private Sub cmb_Pracownik_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cmb_Pracownik.SelectedIndexChanged
         If loaded Then
             If Not zapisane Then
                 ' Setting SelectedIndex back to pracIdx below raises this event again. This check

@@ -136,7 +136,7 @@ Partial Public Class Form1
     End Function
 
 
-    Private Sub ZbiorczeUprawnieniaToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles MenuOsoba_ZbiorczeUprawnienia.Click
+    Private Sub MenuOsoba_ZbiorczeUprawnienia_Click(sender As Object, e As EventArgs) Handles MenuOsoba_ZbiorczeUprawnienia.Click
         bt_I_ZbiorczeUpr_Click(bt_I_ZbiorczeUpr, Nothing)
     End Sub
 
@@ -278,7 +278,7 @@ Partial Public Class Form1
                 DtPrcCpy = load_prac_dt_bezwar(Me.DGVdaneRight, False)
 
             End If
-            LPanelFill_Down_Paint(Nothing, Nothing)
+            LPanelFill_Down2_ZAPISZ_Resize(Nothing, Nothing)
         End If
 
     End Sub
@@ -355,8 +355,8 @@ Partial Public Class Form1
         End If
         filtry_vis_off()
         opcje = opcjeEnum.Start
-        RPanelFill_Down_Paint(Nothing, Nothing)
-        LPanelFill_Down_Paint(Nothing, Nothing)
+        RPanelFill_Down_Resize(Nothing, Nothing)
+        LPanelFill_Down2_ZAPISZ_Resize(Nothing, Nothing)
 
         RPanelFill_Top_Fiskalne.Visible = False
         LinkiPracownik(False, False, False)

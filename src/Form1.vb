@@ -396,7 +396,7 @@ Partial Public Class Form1
         lb_LOpis.Text = Opis & " do wyboru dla pracownika"
         lb_ROpis.Text = Opis & " dostępne"
         lb_opis.Text = "Profilowanie" & NewLine(1) & Opis
-        LPanelFill_Down_Paint(Nothing, Nothing)
+        LPanelFill_Down2_ZAPISZ_Resize(Nothing, Nothing)
         LinkiPracownik(True, True, True)
     End Sub
 
@@ -455,7 +455,7 @@ Partial Public Class Form1
         lb_LOpis.Text = "Pracownicy z dostępem"
         lb_ROpis.Text = "Pozostali pracownicy"
         lb_opis.Text = "Profilowanie od strony obiektu:" & NewLine(1) & BtCopyStr(n)
-        LPanelFill_Down_Paint(Nothing, Nothing)
+        LPanelFill_Down2_ZAPISZ_Resize(Nothing, Nothing)
     End Sub
 #End Region
 
