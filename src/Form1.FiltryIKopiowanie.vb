@@ -248,7 +248,7 @@ Partial Public Class Form1
         " GROUP BY LTRIM (RTRIM (ISNULL (ss_hid,hostname))), ss_apid, LTRIM (RTRIM (program_name)), RTRIM (loginame), RTRIM (uz_Nazwisko+' '+uz_Imie), uz_id, hostprocess"
         ' The database name is built into the query text, and the pd_sesja join only matches
         ' sessions whose ss_data lies within 30 seconds of the process login_time.
-        If Sql_Select(SqlConn, True, DtWork, S, "Błąd ustawienia odczytu kto pracuje na bazie Insert GT.", Nothing, 1500, Nothing) Then
+        If sql_Select(SqlConn, True, DtWork, S, "Błąd ustawienia odczytu kto pracuje na bazie Insert GT.", Nothing, 1500, Nothing) Then
 
             For Each r As DataRow In DtWork.Rows
                 If Not IsDBNull(r.Item("uz_id")) Then
@@ -269,7 +269,7 @@ Partial Public Class Form1
             Dim RightTxt As String
             Dim LeftTxt As String
             Dim LeftU As String = ""
-            Dim iloscIstniejacychUprawnien As Integer
+            Dim kolejneIdUzup As Integer
             Dim Uzytkownik_id As String
             Dim DtWork As New DataTable
             Dim t As SqlTransaction = Nothing
@@ -304,7 +304,7 @@ Partial Public Class Form1
             'i dla wszystkich pracowników zaznaczonych w prawym gridzie dodaje uprawnienia
             cmd = New SqlCommand
             Try
-                t = Myconn.sqlconn.BeginTransaction
+                t = Myconn.SqlConn.BeginTransaction
                 iTmp = 0
                 iMax = DGVdaneRight.Rows.Count
                 cmd.Connection = Myconn.SqlConn
@@ -325,21 +325,21 @@ Partial Public Class Form1
                         'Wyszukuje użytkownik nie posiadające wybranych uprawnień
                         S = "SELECT upr_id FROM dbo.pd_Uprawnienie LEFT JOIN dbo.pd_UzytkUpraw ON (upr_id=uzup_UprawId and uzup_UzytkId=" & Uzytkownik_id & ") WHERE ISNULL (uzup_UprawId,-1)<0 AND upr_id IN (" & LeftU & ")"
                         'pobieram je do datatable
-                        If Sql_Select(Myconn.SqlConn, True, DtWork, S, "Błąd sprawdzania uprawnień", t, 1500, Nothing) Then
-                            ' UPR_MAX_id gives the first uzup_id for this user's new rows, and it
+                        If sql_Select(Myconn.SqlConn, True, DtWork, S, "Błąd sprawdzania uprawnień", t, 1500, Nothing) Then
+                            ' upr_max_id gives the first uzup_id for this user's new rows, and it
                             ' is asked for room for DtWork.Rows.Count rows. Each insert below then
                             ' takes the next number, so a user gaining 3 permissions starting at
                             ' 500 gets ids 500, 501 and 502.
-                            iloscIstniejacychUprawnien = UPR_MAX_id(DtWork.Rows.Count, t)
+                            kolejneIdUzup = upr_max_id(DtWork.Rows.Count, t)
                             'dodaje uprawnienia do użytkownika
                             For Each dr As DataRow In DtWork.Rows
                                 cmd.CommandText = "INSERT INTO dbo.pd_UzytkUpraw (uzup_id, uzup_UzytkId, uzup_UprawId) VALUES (@uzup_id, @uzup_UzytkId, @uzup_UprawId)"
                                 cmd.Parameters.Clear()
-                                cmd.Parameters.AddWithValue("@uzup_id", iloscIstniejacychUprawnien)
+                                cmd.Parameters.AddWithValue("@uzup_id", kolejneIdUzup)
                                 cmd.Parameters.AddWithValue("@uzup_UzytkId", Uzytkownik_id)
                                 cmd.Parameters.AddWithValue("@uzup_UprawId", dr.Item("upr_id"))
                                 cmd.ExecuteNonQuery()
-                                iloscIstniejacychUprawnien = iloscIstniejacychUprawnien + 1
+                                kolejneIdUzup = kolejneIdUzup + 1
                             Next
                         End If
                     End If
@@ -399,12 +399,12 @@ Partial Public Class Form1
             End If
 
         End If
-        Dim PracFrom As Integer
-        Dim PracTo As Integer
+        Dim PracDst As Integer
+        Dim PracWzr As Integer
         If cmb_Pracownik2.SelectedIndex >= 0 Then
             ' This assumes the combo lists the employees in the same order as the rows of
             ' DtPracownicy2.
-            PracTo = DtPracownicy2.Rows(cmb_Pracownik2.SelectedIndex).Item("uz_id")
+            PracWzr = DtPracownicy2.Rows(cmb_Pracownik2.SelectedIndex).Item("uz_id")
         Else
             TipShowUni(cmb_Pracownik2, ToolTip1, "Wybierz pracownika", True, 1.5D)
             Exit Sub
@@ -420,12 +420,12 @@ Partial Public Class Form1
             ss1.Refresh()
             Me.Refresh()
             If D1.Cells("uz_check").Value Then
-                ' Every checked employee on the right is passed as PracFrom, and the employee
-                ' chosen in the combo is passed as PracTo, for each checked item on the left.
-                PracFrom = D1.Cells("uz_id").Value
+                ' Every checked employee on the right is passed as PracDst, and the employee
+                ' chosen in the combo is passed as PracWzr, for each checked item on the left.
+                PracDst = D1.Cells("uz_id").Value
                 ' In demo mode only the demo employee is processed, and other checked rows are
                 ' skipped.
-                If Not (Demo And (Not DemoIdPrac = PracFrom)) Then
+                If Not (Demo And (Not DemoIdPrac = PracDst)) Then
                     For Each D2 As Object In DGVdaneLeft.Rows
                         If D2.Cells("uz_check").Value Then
 
@@ -435,25 +435,25 @@ Partial Public Class Form1
                             Select Case D2.Cells("id").Value
 
                                 Case 0 'uprawnienia
-                                    Kopiuj_Uprawnienia(PracTo, PracFrom, ch_SQLSrc.Checked)
+                                    Kopiuj_Uprawnienia(PracWzr, PracDst, ch_SQLSrc.Checked)
                                 Case 1 'Grid
-                                    Kopiuj_GRID(PracTo, PracFrom, D1.Cells("uz_prc").Value.ToString, cmb_Pracownik2.Text.Trim, ch_SQLSrc.Checked)
+                                    Kopiuj_GRID(PracWzr, PracDst, D1.Cells("uz_prc").Value.ToString, cmb_Pracownik2.Text.Trim, ch_SQLSrc.Checked)
                                 Case 2 'zestawienia
-                                    kopiuj_profile(0, PracTo, PracFrom, D1.Cells("uz_prc").Value.ToString)
+                                    kopiuj_profile(0, PracWzr, PracDst, D1.Cells("uz_prc").Value.ToString)
                                 Case 3 'urzadzenia ksiegowe
-                                    kopiuj_profile(1, PracTo, PracFrom, D1.Cells("uz_prc").Value.ToString)
+                                    kopiuj_profile(1, PracWzr, PracDst, D1.Cells("uz_prc").Value.ToString)
                                 Case 4 'urzadzenia Fiskalne
-                                    kopiuj_profile(5, PracTo, PracFrom, D1.Cells("uz_prc").Value.ToString)
+                                    kopiuj_profile(5, PracWzr, PracDst, D1.Cells("uz_prc").Value.ToString)
                                 Case 5 'Raporty
-                                    kopiuj_profile(2, PracTo, PracFrom, D1.Cells("uz_prc").Value.ToString)
+                                    kopiuj_profile(2, PracWzr, PracDst, D1.Cells("uz_prc").Value.ToString)
                                 Case 6 'Magazyn
-                                    kopiuj_profile(6, PracTo, PracFrom, D1.Cells("uz_prc").Value.ToString)
+                                    kopiuj_profile(6, PracWzr, PracDst, D1.Cells("uz_prc").Value.ToString)
                                 Case 7 'MagazynMM
-                                    kopiuj_profile(3, PracTo, PracFrom, D1.Cells("uz_prc").Value.ToString)
+                                    kopiuj_profile(3, PracWzr, PracDst, D1.Cells("uz_prc").Value.ToString)
                                 Case 8 'Skladniki
-                                    kopiuj_profile(4, PracTo, PracFrom, D1.Cells("uz_prc").Value.ToString)
+                                    kopiuj_profile(4, PracWzr, PracDst, D1.Cells("uz_prc").Value.ToString)
                                 Case 9 'Magazyny Kasowe
-                                    kopiuj_profile(7, PracTo, PracFrom, D1.Cells("uz_prc").Value.ToString)
+                                    kopiuj_profile(7, PracWzr, PracDst, D1.Cells("uz_prc").Value.ToString)
                             End Select
                         End If
                     Next
@@ -507,7 +507,7 @@ Partial Public Class Form1
                 s = s & "WHERE uzup_Id NOT IN (SELECT min (uzup_Id) FROM (SELECT U2.uzup_id, U2.uzup_UzytkId, U2.UzUp_UprawId FROM dbo.pd_UzytkUpraw U2 INNER JOIN (SELECT uzup_UzytkId, uzup_UprawId FROM dbo.pd_UzytkUpraw GROUP BY uzup_UzytkId, uzup_UprawId Having count (*)>1) as BD2 " & Environment.NewLine
                 s = s & "ON U2.uzup_UzytkId=BD2.uzup_UzytkId AND U2.uzup_UprawId=BD2.uzup_UprawId) Z GROUP BY uzup_UzytkId, uzup_UprawId))"
                 Try
-                    trak = Myconn.sqlconn.BeginTransaction
+                    trak = Myconn.SqlConn.BeginTransaction
 
                     ' The commit happens only when sql_Exec reports success. Otherwise the delete
                     ' is rolled back and the table is left unchanged.

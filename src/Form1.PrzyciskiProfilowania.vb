@@ -13,7 +13,7 @@ Partial Public Class Form1
         ' &HFF stays as the value for the user options. Only the object options set a real ModId,
         ' and only the object branch uses it to index SQLPoz and MgxStr.
         Dim ModId As Byte = &HFF
-        Dim xx As Integer
+        Dim nr_wiersza As Integer
         Dim a_ilewierszy As Integer
         Dim WybPrac As New WybierzPrac
         Select Case opcje
@@ -73,7 +73,7 @@ Partial Public Class Form1
                 pg1.Visible = True
                 ss1.Refresh()
                 System.Windows.Forms.Application.DoEvents()
-                xx = 0
+                nr_wiersza = 0
                 a_ilewierszy = Uzytk.Rows.Count()
                 For Each UzWiersz In Uzytk.Rows
 
@@ -83,11 +83,11 @@ Partial Public Class Form1
                             wynikineg = False
                         End If
                     End If
-                    xx += 1
+                    nr_wiersza += 1
                     ' Each row counts toward progress, whether or not it is ticked. For example, 3
                     ' of 8 rows gives Int(37.5) = 37, and the last row gives 100. With no rows the
                     ' loop never runs, so there is no division by zero.
-                    pg1.Value = Int(xx / a_ilewierszy * 100)
+                    pg1.Value = Int(nr_wiersza / a_ilewierszy * 100)
                     ss1.Refresh()
                     System.Windows.Forms.Application.DoEvents()
                 Next
@@ -140,7 +140,7 @@ Partial Public Class Form1
                 pg1.Visible = True
                 ss1.Refresh()
                 System.Windows.Forms.Application.DoEvents()
-                xx = 0
+                nr_wiersza = 0
                 a_ilewierszy = Uzytk.Rows.Count
                 For Each UzWiersz In Uzytk.Rows
                     If UzWiersz("uz_check") Then
@@ -149,8 +149,8 @@ Partial Public Class Form1
                             wynikineg = False
                         End If
                     End If
-                    xx += 1
-                    pg1.Value = Int(xx / a_ilewierszy * 100)
+                    nr_wiersza += 1
+                    pg1.Value = Int(nr_wiersza / a_ilewierszy * 100)
                     ss1.Refresh()
                     System.Windows.Forms.Application.DoEvents()
                 Next

@@ -195,7 +195,7 @@ Partial Public Class Form1
         Dim Wybrany_Uz_id As String = Form1.DtPracownicy.Rows(cmb_Pracownik.SelectedIndex)("uz_id").ToString.Trim
         Dim Id_apr_Uzyt, id_upr As Integer
 
-        Dim zmiana_Gild As Boolean
+        Dim zmiana_Stanu As Boolean
         Dim zaznacz As Boolean
 
         If opcje = Form1.opcjeEnum.UprawnieniaPracownika Then
@@ -233,13 +233,13 @@ Partial Public Class Form1
                     id_upr = CType(row("upr_id"), Integer)
                     zaznacz = CType(row("uz_check"), Boolean)
 
-                    zmiana_Gild = False
+                    zmiana_Stanu = False
                     ' Only the first DtRight row with this upr_id is compared, because both
                     ' branches leave the loop.
                     For Each pr_row As DataRow In Form1.DtRight.Rows
                         If pr_row("upr_id") = id_upr Then
                             If pr_row("uz_check") <> zaznacz Then
-                                zmiana_Gild = True
+                                zmiana_Stanu = True
                                 Exit For
                             Else
                                 Exit For ' nie bylo zmian wiec nie potrzebna aktualizacja
@@ -247,7 +247,7 @@ Partial Public Class Form1
 
                         End If
                     Next
-                    If zmiana_Gild = True Then
+                    If zmiana_Stanu = True Then
 
                         komenda.Parameters.Clear()
                         If zaznacz = True Then
@@ -350,7 +350,7 @@ Partial Public Class Form1
         Me.DGVdaneLeft.DataSource = Nothing
         Dim Prac_Id As String
 
-        Dim [SELECT] As String
+        Dim sQuery As String
         If Me.cmb_Pracownik.SelectedIndex >= 0 Then
             Prac_Id = Form1.DtPracownicy.Rows(Me.cmb_Pracownik.SelectedIndex)("uz_id").ToString.Trim
             Me.bt_Lok.Enabled = True
@@ -364,11 +364,11 @@ Partial Public Class Form1
         ' Each Zst_ column tests bits of upr_program. Sub is set when bit 1 or bit 256 is set, and
         ' the others test one bit each (2, 8, 4, 16, 32). For example, a value of 10 gives Rach
         ' and Rew but not Sub.
-        [SELECT] = "Select upr_id, Case When uzup_UprawId Is NULL Then cast (0 As bit) Else cast (1 As bit) End As uz_check, upr_Modul, upr_Nazwa As Zst_Nazwa, Case When (upr_program & 257) >0 Then 'Sub' else '' end as Zst_Sub, case when (upr_program & 2)=2 then 'Rach' else '' end as Zst_Rach,"
-        [SELECT] &= "case  when (upr_program & 8)=8 then 'Rew' else '' end as Zst_Rew, case when (upr_program & 4)=4 then 'mGrat' else '' end as Zst_mGrat,"
-        [SELECT] &= "case WHEN (upr_program & 16)=16 then 'Grat' else '' end as Zst_Grat, case (upr_program & 32) when 32 then 'Gest' else '' end as Zst_Gest"
-        [SELECT] &= " FROM dbo.pd_Uprawnienie LEFT JOIN dbo.pd_UzytkUpraw ON upr_id=uzup_UprawId AND uzup_UzytkId=" & Prac_Id
-        [SELECT] &= " ORDER BY upr_Modul, upr_Nazwa"
+        sQuery = "Select upr_id, Case When uzup_UprawId Is NULL Then cast (0 As bit) Else cast (1 As bit) End As uz_check, upr_Modul, upr_Nazwa As Zst_Nazwa, Case When (upr_program & 257) >0 Then 'Sub' else '' end as Zst_Sub, case when (upr_program & 2)=2 then 'Rach' else '' end as Zst_Rach,"
+        sQuery &= "case  when (upr_program & 8)=8 then 'Rew' else '' end as Zst_Rew, case when (upr_program & 4)=4 then 'mGrat' else '' end as Zst_mGrat,"
+        sQuery &= "case WHEN (upr_program & 16)=16 then 'Grat' else '' end as Zst_Grat, case (upr_program & 32) when 32 then 'Gest' else '' end as Zst_Gest"
+        sQuery &= " FROM dbo.pd_Uprawnienie LEFT JOIN dbo.pd_UzytkUpraw ON upr_id=uzup_UprawId AND uzup_UzytkId=" & Prac_Id
+        sQuery &= " ORDER BY upr_Modul, upr_Nazwa"
         If Prac_Id = "-1" Then
             Me.DGVdaneLeft.Rows.Clear()
         End If
@@ -380,7 +380,7 @@ Partial Public Class Form1
         End If
         ' Both tables are filled from the same query. DtRight is kept as the baseline that
         ' zapisz_uprawnienia compares DtLeft against.
-        If sql_Select(Me.Myconn.SqlConn, True, Form1.DtRight, [SELECT], "Błąd odczytu danych uprawnień", Nothing, 1500, Nothing) AndAlso sql_Select(Me.Myconn.SqlConn, True, Form1.DtLeft, [SELECT], "Błąd odczytu danych uprawnień", Nothing, 1500, Nothing) Then
+        If sql_Select(Me.Myconn.SqlConn, True, Form1.DtRight, sQuery, "Błąd odczytu danych uprawnień", Nothing, 1500, Nothing) AndAlso sql_Select(Me.Myconn.SqlConn, True, Form1.DtLeft, sQuery, "Błąd odczytu danych uprawnień", Nothing, 1500, Nothing) Then
 
             If Prac_Id = "-1" Then
                 Form1.DtLeft.Rows.Clear()

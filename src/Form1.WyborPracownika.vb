@@ -125,7 +125,7 @@ Partial Public Class Form1
     ''' </summary>
     Private Sub UstawDanePracownikaMagazynKasaUpr()
         Dim uz_id As Integer
-        Dim DtCus As New DataTable
+        Dim DtDomyslnePrac As New DataTable
         If cmb_Pracownik.SelectedIndex > -1 Then
             ' The combo index is used as a row index, so the combo items must be in the same order
             ' as the rows of DtPracownicy.
@@ -139,16 +139,16 @@ Partial Public Class Form1
 
             ' The controls are updated only when exactly one row comes back. Otherwise they keep
             ' the previous employee's values.
-            If Wspolne_RALSAZA.sql_Select(Myconn.SqlConn, True, DtCus, sqlstring, "Błąd odczytu danych domyślnych pracownika", Nothing, 1500, Nothing) AndAlso DtCus.Rows.Count = 1 Then
+            If Wspolne_RALSAZA.sql_Select(Myconn.SqlConn, True, DtDomyslnePrac, sqlstring, "Błąd odczytu danych domyślnych pracownika", Nothing, 1500, Nothing) AndAlso DtDomyslnePrac.Rows.Count = 1 Then
                 ' Any failure in these steps is swallowed, and the controls after the failing step
                 ' keep their earlier values.
                 Try
                     cmbMKasa.CzyscWybor()
-                    cmbMKasa.WybierzOpcjeID(If(IsDBNull(DtCus.Rows(0).Item("uz_idKasy")), 0, CInt(DtCus.Rows(0).Item("uz_idKasy"))))
-                    cmbMmagazyn.WybierzOpcjeID(CInt(DtCus.Rows(0).Item("IdMag")))
-                    cmbMGrupaUzytk.WybierzOpcjeID(CInt(DtCus.Rows(0).Item("IdGrp")))
-                    lb_ZmianaKasy.Text = "Upr. Zmiana Kasy: " & If(CBool(DtCus.Rows(0).Item("ZmKas")), "TAK", "NIE")
-                    lb_ZmianaMagazynu.Text = "Upr. Zmiana Magazynu: " & If(CBool(DtCus.Rows(0).Item("ZmMag")), "TAK", "NIE")
+                    cmbMKasa.WybierzOpcjeID(If(IsDBNull(DtDomyslnePrac.Rows(0).Item("uz_idKasy")), 0, CInt(DtDomyslnePrac.Rows(0).Item("uz_idKasy"))))
+                    cmbMmagazyn.WybierzOpcjeID(CInt(DtDomyslnePrac.Rows(0).Item("IdMag")))
+                    cmbMGrupaUzytk.WybierzOpcjeID(CInt(DtDomyslnePrac.Rows(0).Item("IdGrp")))
+                    lb_ZmianaKasy.Text = "Upr. Zmiana Kasy: " & If(CBool(DtDomyslnePrac.Rows(0).Item("ZmKas")), "TAK", "NIE")
+                    lb_ZmianaMagazynu.Text = "Upr. Zmiana Magazynu: " & If(CBool(DtDomyslnePrac.Rows(0).Item("ZmMag")), "TAK", "NIE")
                     ' The links are enabled only when opcjaTbc is 17.
                     lk_DefKasa.Enabled = (opcjaTbc = 17)
                     lk_DefMagazyn.Enabled = (opcjaTbc = 17)
@@ -216,14 +216,14 @@ Partial Public Class Form1
                     ' Only this mode stores the new index in pracIdx here. With no selection, id 0
                     ' is passed on.
                     pracIdx = cmb_Pracownik.SelectedIndex
-                    Dim idx As Integer
+                    Dim IdPracownika As Integer
                     If pracIdx >= 0 Then
-                        idx = DtPracownicy.Rows(pracIdx)("uz_id")
+                        IdPracownika = DtPracownicy.Rows(pracIdx)("uz_id")
                     Else
-                        idx = 0
+                        IdPracownika = 0
                     End If
 
-                    urzadzenia_db(idx, True)
+                    urzadzenia_db(IdPracownika, True)
                     cmbMUF_Zmiana()
                     UstawDanePracownikaMagazynKasaUpr()
                 Case opcjeEnum.ZestawieniaObj

@@ -16,8 +16,8 @@ Partial Public Class Form1
     Private Function Kopiuj_GRID(IdPracWzr As Integer, IdPracDst As Integer, prac_dst_nazwa As String, prac_wzr_nazwa As String, ZewnetrznaDB As Boolean) As Boolean
         Dim DtKonfUsr As New DataTable
         Dim prmU(6) As SqlParameter
-        Dim prmUex(4) As SqlParameter
-        Dim prmVUex(9) As SqlParameter
+        Dim prmVU(4) As SqlParameter
+        Dim prmUex(9) As SqlParameter
         Dim wynik As Boolean
         Dim GridExist As Boolean
         Dim trans As SqlTransaction = Nothing
@@ -27,12 +27,12 @@ Partial Public Class Form1
         Dim IDPracWzrStr As String
         Dim IDPracDstStr As String
 
-        Dim Sqlconnn As SqlConnection
+        Dim SqlConnWzr As SqlConnection
 
         If ZewnetrznaDB Then
-            Sqlconnn = MyConn2.SqlConn
+            SqlConnWzr = MyConn2.SqlConn
         Else
-            Sqlconnn = Myconn.SqlConn
+            SqlConnWzr = Myconn.SqlConn
         End If
 
         ' The destination is checked on Myconn and the source on its own connection. The copy is
@@ -40,7 +40,7 @@ Partial Public Class Form1
         If pracuje_uzytkownik(IdPracDst, Myconn.SqlConn) Then
             blad("Pracownik docelowy: " & prac_dst_nazwa.Replace("--- ", "") & " ma uruchomiony program Insert GT. Kopiowanie list nie możliwe")
             Return False
-        ElseIf pracuje_uzytkownik(IdPracWzr, Sqlconnn) Then
+        ElseIf pracuje_uzytkownik(IdPracWzr, SqlConnWzr) Then
             blad("Pracownik źródłowy: " & prac_wzr_nazwa.Replace("--- ", "") & " ma uruchomionego program Insert GT. Kopiowanie list nie możliwe")
             Return False
         End If
@@ -60,7 +60,7 @@ Partial Public Class Form1
                 If ZewnetrznaDB = True Then
                     ' An external source is read on its own connection, outside the transaction.
                     ' Only the writes are transactional.
-                    wynik = sql_Select(Sqlconnn, wynik, DtKonfUsr, "SELECT * FROM [dbo].[gr__Konfiguracja] WHERE cg_User=" & IDPracWzrStr, "Błąd odczytu danych z bazy SQL.")
+                    wynik = sql_Select(SqlConnWzr, wynik, DtKonfUsr, "SELECT * FROM [dbo].[gr__Konfiguracja] WHERE cg_User=" & IDPracWzrStr, "Błąd odczytu danych z bazy SQL.")
                     If wynik = True Then
                         ' This guards the fixed seven-column INSERT below against a different
                         ' table layout in the source database: the whole copy is rolled back.
@@ -107,7 +107,7 @@ Partial Public Class Form1
             End If
             If wynik = True Then
                 If ZewnetrznaDB Then
-                    wynik = sql_Select(Sqlconnn, wynik, DtKonfUsr, "SELECT * FROM [dbo].[vw__Konfiguracja] WHERE vwcg_User=" & IDPracWzrStr, "Błąd odczytu danych z bazy SQL.")
+                    wynik = sql_Select(SqlConnWzr, wynik, DtKonfUsr, "SELECT * FROM [dbo].[vw__Konfiguracja] WHERE vwcg_User=" & IDPracWzrStr, "Błąd odczytu danych z bazy SQL.")
                     If wynik = True Then
                         ' This is the same layout guard, for the five columns in the INSERT below.
                         If DtKonfUsr.Columns.Count <> 5 Then
@@ -116,13 +116,13 @@ Partial Public Class Form1
                         Else
                             Sql = "INSERT INTO [dbo].[vw__Konfiguracja] (vwcg_Section,vwcg_User,vwcg_Service,vwcg_Data,vwcg_FiltersData)" & " VALUES (@vgSec,@vgUsr,@vgSrv,@vgDt,@vgFDt)"
                             For Each rekord As DataRow In DtKonfUsr.Rows
-                                prmUex(0) = New SqlParameter("@vgSec", If(IsDBNull(rekord("vwcg_Section")), DBNull.Value, rekord("vwcg_Section"))) With {.SqlDbType = SqlDbType.VarChar}
-                                prmUex(1) = New SqlParameter("@vgUsr", IdPracDst) With {.SqlDbType = SqlDbType.Int}     '<- IdPracDst
-                                prmUex(2) = New SqlParameter("@vgSrv", If(IsDBNull(rekord("vwcg_Service")), DBNull.Value, rekord("vwcg_Service"))) With {.SqlDbType = SqlDbType.Int}
-                                prmUex(3) = New SqlParameter("@vgDt", If(IsDBNull(rekord("vwcg_Data")), DBNull.Value, rekord("vwcg_Data"))) With {.SqlDbType = SqlDbType.Image}
-                                prmUex(4) = New SqlParameter("@vgFDt", If(IsDBNull(rekord("vwcg_FiltersData")), DBNull.Value, rekord("vwcg_FiltersData"))) With {.SqlDbType = SqlDbType.Image}
+                                prmVU(0) = New SqlParameter("@vgSec", If(IsDBNull(rekord("vwcg_Section")), DBNull.Value, rekord("vwcg_Section"))) With {.SqlDbType = SqlDbType.VarChar}
+                                prmVU(1) = New SqlParameter("@vgUsr", IdPracDst) With {.SqlDbType = SqlDbType.Int}     '<- IdPracDst
+                                prmVU(2) = New SqlParameter("@vgSrv", If(IsDBNull(rekord("vwcg_Service")), DBNull.Value, rekord("vwcg_Service"))) With {.SqlDbType = SqlDbType.Int}
+                                prmVU(3) = New SqlParameter("@vgDt", If(IsDBNull(rekord("vwcg_Data")), DBNull.Value, rekord("vwcg_Data"))) With {.SqlDbType = SqlDbType.Image}
+                                prmVU(4) = New SqlParameter("@vgFDt", If(IsDBNull(rekord("vwcg_FiltersData")), DBNull.Value, rekord("vwcg_FiltersData"))) With {.SqlDbType = SqlDbType.Image}
 
-                                wynik = sql_Exec(Myconn.SqlConn, wynik, Sql, "Błąd kopiowania ustawień GRID/Konfiguracja", trans, prmUex)
+                                wynik = sql_Exec(Myconn.SqlConn, wynik, Sql, "Błąd kopiowania ustawień GRID/Konfiguracja", trans, prmVU)
                                 If wynik = False Then Exit For
                             Next rekord
                         End If
@@ -145,7 +145,7 @@ Partial Public Class Form1
 
                     If wynik = True Then
                         If ZewnetrznaDB Then
-                            wynik = sql_Select(Sqlconnn, wynik, DtKonfUsr, "SELECT * FROM [dbo].[gr__KonfiguracjaEx] WHERE cge_User=" & IDPracWzrStr, "Błąd odczytu danych z bazy SQL.")
+                            wynik = sql_Select(SqlConnWzr, wynik, DtKonfUsr, "SELECT * FROM [dbo].[gr__KonfiguracjaEx] WHERE cge_User=" & IDPracWzrStr, "Błąd odczytu danych z bazy SQL.")
                             If wynik = True Then
 
                                 ' This is the same layout guard, for the ten columns in the INSERT
@@ -157,17 +157,17 @@ Partial Public Class Form1
 
                                     Sql = "INSERT INTO [dbo].[gr__KonfiguracjaEx] (cge_Section,cge_User,cge_Service,cge_Version,cge_BinListInfo,cge_BinColumns,cge_BinTables,cge_BinVisibility,cge_Sql,cge_LastUpdateVersion)" & " VALUES (@cgeSec,@cgeUsr,@cgeSrv,@cgeVer,@cgeLI,@cgeBC,@cgeBT,@cgeBV,@cgeSQ,@cgeLUV)"
                                     For Each rekord As DataRow In DtKonfUsr.Rows
-                                        prmVUex(0) = New SqlParameter("@cgeSec", If(IsDBNull(rekord("cge_Section")), DBNull.Value, rekord("cge_Section"))) With {.SqlDbType = SqlDbType.VarChar}
-                                        prmVUex(1) = New SqlParameter("@cgeUsr", IdPracDst) With {.SqlDbType = SqlDbType.Int}    '<- ID pracDst
-                                        prmVUex(2) = New SqlParameter("@cgeSrv", If(IsDBNull(rekord("cge_Service")), DBNull.Value, rekord("cge_Service"))) With {.SqlDbType = SqlDbType.Int}
-                                        prmVUex(3) = New SqlParameter("@cgeVer", If(IsDBNull(rekord("cge_Version")), DBNull.Value, rekord("cge_Version"))) With {.SqlDbType = SqlDbType.VarChar}
-                                        prmVUex(4) = New SqlParameter("@cgeLI", If(IsDBNull(rekord("cge_BinListInfo")), DBNull.Value, rekord("cge_BinListInfo"))) With {.SqlDbType = SqlDbType.Image}
-                                        prmVUex(5) = New SqlParameter("@cgeBC", If(IsDBNull(rekord("cge_BinColumns")), DBNull.Value, rekord("cge_BinColumns"))) With {.SqlDbType = SqlDbType.Image}
-                                        prmVUex(6) = New SqlParameter("@cgeBT", If(IsDBNull(rekord("cge_BinTables")), DBNull.Value, rekord("cge_BinTables"))) With {.SqlDbType = SqlDbType.Image}
-                                        prmVUex(7) = New SqlParameter("@cgeBV", If(IsDBNull(rekord("cge_BinVisibility")), DBNull.Value, rekord("cge_BinVisibility"))) With {.SqlDbType = SqlDbType.Image}
-                                        prmVUex(8) = New SqlParameter("@cgeSQ", If(IsDBNull(rekord("cge_Sql")), DBNull.Value, rekord("cge_Sql"))) With {.SqlDbType = SqlDbType.Text}
-                                        prmVUex(9) = New SqlParameter("@cgeLUV", If(IsDBNull(rekord("cge_LastUpdateVersion")), DBNull.Value, rekord("cge_LastUpdateVersion"))) With {.SqlDbType = SqlDbType.VarChar}
-                                        wynik = sql_Exec(Myconn.SqlConn, wynik, Sql, "Błąd kopiowania ustawień GRID Rozszerzony", trans, prmVUex)
+                                        prmUex(0) = New SqlParameter("@cgeSec", If(IsDBNull(rekord("cge_Section")), DBNull.Value, rekord("cge_Section"))) With {.SqlDbType = SqlDbType.VarChar}
+                                        prmUex(1) = New SqlParameter("@cgeUsr", IdPracDst) With {.SqlDbType = SqlDbType.Int}    '<- ID pracDst
+                                        prmUex(2) = New SqlParameter("@cgeSrv", If(IsDBNull(rekord("cge_Service")), DBNull.Value, rekord("cge_Service"))) With {.SqlDbType = SqlDbType.Int}
+                                        prmUex(3) = New SqlParameter("@cgeVer", If(IsDBNull(rekord("cge_Version")), DBNull.Value, rekord("cge_Version"))) With {.SqlDbType = SqlDbType.VarChar}
+                                        prmUex(4) = New SqlParameter("@cgeLI", If(IsDBNull(rekord("cge_BinListInfo")), DBNull.Value, rekord("cge_BinListInfo"))) With {.SqlDbType = SqlDbType.Image}
+                                        prmUex(5) = New SqlParameter("@cgeBC", If(IsDBNull(rekord("cge_BinColumns")), DBNull.Value, rekord("cge_BinColumns"))) With {.SqlDbType = SqlDbType.Image}
+                                        prmUex(6) = New SqlParameter("@cgeBT", If(IsDBNull(rekord("cge_BinTables")), DBNull.Value, rekord("cge_BinTables"))) With {.SqlDbType = SqlDbType.Image}
+                                        prmUex(7) = New SqlParameter("@cgeBV", If(IsDBNull(rekord("cge_BinVisibility")), DBNull.Value, rekord("cge_BinVisibility"))) With {.SqlDbType = SqlDbType.Image}
+                                        prmUex(8) = New SqlParameter("@cgeSQ", If(IsDBNull(rekord("cge_Sql")), DBNull.Value, rekord("cge_Sql"))) With {.SqlDbType = SqlDbType.Text}
+                                        prmUex(9) = New SqlParameter("@cgeLUV", If(IsDBNull(rekord("cge_LastUpdateVersion")), DBNull.Value, rekord("cge_LastUpdateVersion"))) With {.SqlDbType = SqlDbType.VarChar}
+                                        wynik = sql_Exec(Myconn.SqlConn, wynik, Sql, "Błąd kopiowania ustawień GRID Rozszerzony", trans, prmUex)
                                         If wynik = False Then Exit For
                                     Next rekord
 
@@ -348,7 +348,7 @@ Partial Public Class Form1
     Private Function zapisz_profil_user(idstr As String, id As Integer, tbl As String) As Boolean
         Dim wynik = True
         Dim user As String
-        Dim prac As String
+        Dim obiekt As String
         Dim tran As SqlTransaction = Nothing
         Dim CMD As New SqlCommand
         Dim rekord As DataRow
@@ -363,10 +363,10 @@ Partial Public Class Form1
         ' pf_idUzytkownika and pf_idObiektu.
         If tbl = "uf_KonfiguracjaProfil" Then
             user = "ukp_UzytkId"
-            prac = "ukp_KonfiguracjaId"
+            obiekt = "ukp_KonfiguracjaId"
         Else
             user = "pf_idUzytkownika"
-            prac = "pf_idObiektu"
+            obiekt = "pf_idObiektu"
         End If
 
         ' The view filter is saved here and put back after the save on both outcomes, because the
@@ -389,7 +389,7 @@ Partial Public Class Form1
             For Each rekord In DtLeft.Rows
                 ' The first column of DtLeft holds the object id and is stored trimmed.
                 prmObj.Value = rekord(0).ToString.Trim
-                CMD.CommandText = "INSERT INTO dbo." & tbl & " (" & prac & ", " & user & ") VALUES (@obj,@usr)"
+                CMD.CommandText = "INSERT INTO dbo." & tbl & " (" & obiekt & ", " & user & ") VALUES (@obj,@usr)"
                 ' Fiscal devices keep the default flag set in the grid.
                 If tbl = "uf_KonfiguracjaProfil" Then
                     CMD.CommandText = "INSERT INTO dbo.uf_KonfiguracjaProfil (ukp_KonfiguracjaId, ukp_UzytkId, ukp_Domyslna) VALUES (@obj,@usr,@dom)"

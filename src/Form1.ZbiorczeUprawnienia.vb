@@ -523,12 +523,12 @@ Partial Public Class Form1
 
 
                     Dim x As Integer = 0
-                    Dim ile_modulow_przepisano As Integer = DGVdaneRight.Rows.Count
+                    Dim ile_pracownikow As Integer = DGVdaneRight.Rows.Count
                     For Each row In DGVdaneRight.Rows
                         ' Progress runs from 10 to 100. Example: 3 of 10 rows done gives 10 +
                         ' Int(0.3 * 90) = 37. An empty grid skips the loop, so there is no
                         ' division by zero.
-                        pg1.Value = 10 + Int(x / ile_modulow_przepisano * 90)
+                        pg1.Value = 10 + Int(x / ile_pracownikow * 90)
                         ss1.Refresh()
                         Application.DoEvents()
                         PracId = row.Cells("uz_id").Value.ToString.Trim

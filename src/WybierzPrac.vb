@@ -14,20 +14,20 @@ Public Class WybierzPrac
         ' Header cells (index -1) and the uz_check column itself are skipped, leaving the checkbox
         ' column to the grid.
         If e.ColumnIndex >= 0 AndAlso e.RowIndex >= 0 AndAlso danePrac.Columns(e.ColumnIndex).Name <> "uz_check" Then
-            Dim Kolumn As Boolean = CBool(danePrac.Rows(e.RowIndex).Cells("uz_check").Value)
-            danePrac.Rows(e.RowIndex).Cells("uz_check").Value = Not Kolumn
+            Dim Zaznaczony As Boolean = CBool(danePrac.Rows(e.RowIndex).Cells("uz_check").Value)
+            danePrac.Rows(e.RowIndex).Cells("uz_check").Value = Not Zaznaczony
         End If
     End Sub
     Private Sub daneprac_CellKey(sender As Object, e As KeyEventArgs) Handles danePrac.KeyUp
-        Dim Kolumn As Boolean = False
+        Dim Zaznaczony As Boolean = False
         If e.KeyCode = Keys.Space Then
             ' Every selected row takes the inverse of the first selected row, so a mixed selection
             ' becomes uniform; with none selected nothing changes.
             If danePrac.SelectedRows.Count > 0 Then
-                Kolumn = CBool(danePrac.SelectedRows(0).Cells("uz_check").Value)
+                Zaznaczony = CBool(danePrac.SelectedRows(0).Cells("uz_check").Value)
             End If
             For Each Wiersz As DataGridViewRow In danePrac.SelectedRows
-                Wiersz.Cells("uz_check").Value = Not Kolumn
+                Wiersz.Cells("uz_check").Value = Not Zaznaczony
             Next
             danePrac.Update()
         End If

@@ -78,7 +78,7 @@ Public Class fm_WybierzBazeSQL
     Public Shared Function GTPodmiotList(ByVal PokazBlad As Boolean, ByVal sqlNazwa As String, ByVal sqlLogin As String, ByVal sqlHaslo As String, ByVal sqlWinAuth As Boolean, ByVal CzyNavireo As Boolean, ByRef lDtPodmioty As DataTable, ByVal lProgresBar As ToolStripProgressBar, lLabelBar As ToolStripLabel, lStatusStrip As StatusStrip, MeForm As Form, DodajInfoWersjaSQLStatusLabel As Boolean) As Boolean
         Dim DTInfo As New DataTable
         Dim DTPodmioty2 As New DataTable
-        Dim DTPodmioty1 As New DataTable
+        Dim DTBazySQL As New DataTable
         Dim sqlComm As String
         Dim wersjaSQL As Decimal = 0
         MeForm.Cursor = Cursors.WaitCursor
@@ -156,7 +156,7 @@ Public Class fm_WybierzBazeSQL
 
             lDtPodmioty.Clear()
             Dim OK As Boolean
-            OK = sql_Select(mcnConnect, True, DTPodmioty1, "SELECT name, dbid, databasepropertyex( name, 'Status' ) as Status ,cast(isnull(nullif(databasepropertyex(name, 'IsAutoClose'), 0),0) as int) as AutoClose, '' as DbSize, '' as DbSizeUnallocated " +
+            OK = sql_Select(mcnConnect, True, DTBazySQL, "SELECT name, dbid, databasepropertyex( name, 'Status' ) as Status ,cast(isnull(nullif(databasepropertyex(name, 'IsAutoClose'), 0),0) as int) as AutoClose, '' as DbSize, '' as DbSizeUnallocated " +
                                         "FROM master.dbo.sysdatabases" +
                                         " ORDER by name", Nothing, Nothing, 300, Nothing)
 
@@ -194,7 +194,7 @@ Public Class fm_WybierzBazeSQL
         Dim isFirst As Boolean
         isFirst = True
         IntIndex = 0
-        Dim xTotal As Integer = DTPodmioty1.Rows.Count
+        Dim xTotal As Integer = DTBazySQL.Rows.Count
 
         ' A row comes back only if the database's extended property inspdm (or inspdmQuattro when
         ' CzyNavireo) is 'true'. The ON 1=1 join also needs both 'nazwa' and 'wer' to exist,
@@ -207,16 +207,16 @@ Public Class fm_WybierzBazeSQL
                     " INNER JOIN (select value from sys.extended_properties where class_desc = 'DATABASE' and name = 'wer') as B ON 1=1 " & Environment.NewLine
 
 
-        For Each DTRow2 As DataRow In DTPodmioty1.Rows
+        For Each BazaSQL As DataRow In DTBazySQL.Rows
             Try
-                If Not IsDBNull(DTRow2(0)) Then
+                If Not IsDBNull(BazaSQL(0)) Then
                     If lProgresBar IsNot Nothing Then
                         ' Clamped to 100. xTotal is nonzero inside the loop, since a row is being
                         ' read.
                         lProgresBar.Value = If(Int(CDbl(IntIndex) / CDbl(xTotal) * 100) > 100, 100, Int(CDbl(IntIndex) / CDbl(xTotal) * 100))
                     End If
                     If lLabelBar IsNot Nothing Then
-                        lLabelBar.Text = " Czytam listę baz (" + DTRow2(0).ToString.Trim + ")"
+                        lLabelBar.Text = " Czytam listę baz (" + BazaSQL(0).ToString.Trim + ")"
                     End If
                     If lStatusStrip IsNot Nothing Then
                         lStatusStrip.Refresh()
@@ -227,7 +227,7 @@ Public Class fm_WybierzBazeSQL
                     ' opened throw, and the empty catch below skips them; Using closes it then too.
                     Using mcnConnect As New SqlConnection("server=" & NameConnStr(sqlNazwa) & ";" & IIf(sqlWinAuth, "Integrated Security=SSPI", "uid=" & NameConnStr(sqlLogin) & ";pwd=" & NameConnStr(sqlHaslo)) & ";Connection Timeout=60;database=master")
                     mcnConnect.Open()
-                    mcnConnect.ChangeDatabase(DTRow2(0).ToString)
+                    mcnConnect.ChangeDatabase(BazaSQL(0).ToString)
                     If sql_Select(mcnConnect, True, DTInfo, sqlComm, Nothing, Nothing, 60, Nothing) = True Then
                         If DTInfo.Rows.Count >= 1 Then
                             If Not IsDBNull(DTInfo.Rows(0).Item("pd_Wersja")) Then
@@ -249,7 +249,7 @@ Public Class fm_WybierzBazeSQL
                                     End If
                                     ' Stores the database name on the row just added; bt_OK uses
                                     ' it for ChangeDatabase.
-                                    lDtPodmioty.Rows(lDtPodmioty.Rows.Count - 1).Item("pd_licEmail") = DTRow2(0)
+                                    lDtPodmioty.Rows(lDtPodmioty.Rows.Count - 1).Item("pd_licEmail") = BazaSQL(0)
                                 End If
                             End If
                         End If
@@ -298,8 +298,8 @@ Public Class fm_WybierzBazeSQL
         Dim OK As Boolean
         OK = GTPodmiotList(True, tx_SrvSQL.Text, tx_SrvLogin.Text, tx_SrvHaslo.Text, ch_SrvWinAuth.Checked, True, DTPodmioty, ss_pg, ss_label, SS1, Me, False)
         If OK Then
-            For Each DTRow22 As DataRow In DTPodmioty.Rows
-                cmb_BazaInsert.Items.Add(DTRow22.Item("Nazwa_Podmiotu"))
+            For Each Podmiot As DataRow In DTPodmioty.Rows
+                cmb_BazaInsert.Items.Add(Podmiot.Item("Nazwa_Podmiotu"))
             Next
             cmb_BazaInsert.DroppedDown = True
         End If
