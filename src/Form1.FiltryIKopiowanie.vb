@@ -274,7 +274,6 @@ Partial Public Class Form1
             Dim DtWork As New DataTable
             Dim t As SqlTransaction = Nothing
             Dim cmd As SqlCommand
-            Dim ImieNazwisko As String = Environment.GetEnvironmentVariable("COMPUTERNAME")
             Dim iTmp As Integer
             Dim iMax As Integer
             RightTxt = DtRight.DefaultView.RowFilter

@@ -403,14 +403,12 @@ wyjscie:
     ''' unchanged.
     ''' </summary>
     Public Function upr_max_id(ile As Integer, Optional trans As SqlTransaction = Nothing) As Integer
-        Dim res As Integer = tbl_insIdent_max_id(Myconn.SqlConn, "pd_UzytkUpraw", ile, trans)
-        Return res
+        Return tbl_insIdent_max_id(Myconn.SqlConn, "pd_UzytkUpraw", ile, trans)
     End Function
     ''' <summary>
     ''' Same as upr_max_id, but for gr__KonfiguracjaEx.
     ''' </summary>
     Public Function grk_max_id(ile As Integer, Optional trans As SqlTransaction = Nothing) As Integer
-        Dim res As Integer = tbl_insIdent_max_id(Myconn.SqlConn, "gr__KonfiguracjaEx", ile, trans)
-        Return res
+        Return tbl_insIdent_max_id(Myconn.SqlConn, "gr__KonfiguracjaEx", ile, trans)
     End Function
 End Class

@@ -104,10 +104,9 @@ Partial Public Class Form1
     End Sub
     Private Sub MN_Uprawnienia()
         If (zapisane = False) Then
-            ' 4 + 256 is vbYesNo plus vbDefaultButton2, so pressing Enter answers No and keeps the
-            ' unsaved edits.
+            ' Pressing Enter answers No and keeps the unsaved edits.
             If (MsgBox("Nie zapisane są aktualne ustawienia. Kontynuować ?", _
-                       4 + 256 _
+                       MsgBoxStyle.YesNo Or MsgBoxStyle.DefaultButton2 _
                        , "Profile GT") = vbNo) Then Exit Sub
         End If
 
@@ -186,7 +185,6 @@ Partial Public Class Form1
         Dim Transakcjacommit As SqlTransaction = Nothing
         Dim komenda As SqlCommand
         Dim test As Boolean = False
-        Dim dt As New DataTable
         Dim zm As Integer
 
         Dim nextrow As Integer
@@ -471,7 +469,7 @@ Partial Public Class Form1
     Private Sub InstrukcjaObsługiToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles InstrukcjaObsługiToolStripMenuItem.Click
         ' Quotes are stripped from the executable path so GetDirectoryName can parse it. If no
         ' directory results, the current directory is used instead.
-        Dim PatchPdf As String = Path.GetDirectoryName(Environment.GetCommandLineArgs(0).Replace(Chr(34), "").Replace(Chr(34), "").Replace(Chr(34), "").Trim)
+        Dim PatchPdf As String = Path.GetDirectoryName(Environment.GetCommandLineArgs(0).Replace(ControlChars.Quote, "").Replace(ControlChars.Quote, "").Replace(ControlChars.Quote, "").Trim)
         If String.IsNullOrEmpty(PatchPdf) Then
             PatchPdf = Environment.CurrentDirectory
         End If

@@ -437,7 +437,7 @@ Partial Public Class Form1
     ''' </summary>
     Private Sub jakie_kopiowac_ustawienia(ByVal dane As DataGridView, ByVal CzyZewnetrznaBaza As Boolean)
         Dim dtProfile As New DataTable
-        Dim pp, i As Byte
+        Dim i As Byte
         Dim opis0 As String = "Uprawnienia"
         Dim opis1 As String = "Ustawienia List i Gridów"
         Dim opis2 As String = "Profile Zestawień"
@@ -458,8 +458,7 @@ Partial Public Class Form1
 
         If Wspolne_RALSAZA.sql_Select(Myconn.SqlConn, True, dtProfile, sqlstring, "Błąd ustawienia odczytu danych pracownikow.", Nothing, 1500, Nothing) Then
 
-            pp = uslugi.Length - 1
-            For i = 0 To pp
+            For i = 0 To uslugi.Length - 1
                 Row = dtProfile.NewRow()
                 Row("id") = i
                 Row("uz_check") = 0

@@ -300,11 +300,9 @@ Partial Public Class Form1
     Private Function pracuje_subiekt() As Boolean
         Dim procesy As New DataTable
         Dim wynik As Boolean
-        Dim proc As Process
-        proc = Process.GetCurrentProcess
         ' Connections from this process are excluded by their client process id, so the tool does
         ' not count itself. Quotes in the database name are doubled for the db_id literal.
-        wynik = sql_Select(Myconn.SqlConn, True, procesy, "SELECT count(*) as wynik from master.dbo.sysprocesses WHERE dbid=db_id('" & Replace(Myconn.SqlBaza, "'", "''") & "') and hostprocess<>" & proc.Id.ToString.Trim, "Błąd ustawienia odczytu pracy innych Insert GT.")
+        wynik = sql_Select(Myconn.SqlConn, True, procesy, "SELECT count(*) as wynik from master.dbo.sysprocesses WHERE dbid=db_id('" & Replace(Myconn.SqlBaza, "'", "''") & "') and hostprocess<>" & Process.GetCurrentProcess.Id.ToString.Trim, "Błąd ustawienia odczytu pracy innych Insert GT.")
         If wynik = True Then
             If procesy.Rows(0)("wynik") > 0 Then
                 wynik = True

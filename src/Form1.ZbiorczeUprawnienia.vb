@@ -308,8 +308,7 @@ Partial Public Class Form1
     ''' </summary>
     Private Function pracuje_subiekt(ByVal baza As String) As Boolean
         Dim dtQ As New DataTable
-        Dim Proces As Process = Process.GetCurrentProcess
-        pracuje_subiekt = sql_Select(Myconn.SqlConn, True, dtQ, "Select count(*) As wynik from master.dbo.sysprocesses where dbid= db_id('" & baza.Replace("'", "''") & "') and hostprocess<>" & Proces.Id.ToString.Trim, "Błąd ustawienia odczytu pracy innych programów.", Nothing, 1500, Nothing)
+        pracuje_subiekt = sql_Select(Myconn.SqlConn, True, dtQ, "Select count(*) As wynik from master.dbo.sysprocesses where dbid= db_id('" & baza.Replace("'", "''") & "') and hostprocess<>" & Process.GetCurrentProcess.Id.ToString.Trim, "Błąd ustawienia odczytu pracy innych programów.", Nothing, 1500, Nothing)
         If pracuje_subiekt Then
             If dtQ.Rows(0)("wynik") > 0 Then
                 pracuje_subiekt = True

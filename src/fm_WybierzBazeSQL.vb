@@ -77,7 +77,6 @@ Public Class fm_WybierzBazeSQL
     ''' </summary>
     Public Shared Function GTPodmiotList(ByVal PokazBlad As Boolean, ByVal sqlNazwa As String, ByVal sqlLogin As String, ByVal sqlHaslo As String, ByVal sqlWinAuth As Boolean, ByVal CzyNavireo As Boolean, ByRef lDtPodmioty As DataTable, ByVal lProgresBar As ToolStripProgressBar, lLabelBar As ToolStripLabel, lStatusStrip As StatusStrip, MeForm As Form, DodajInfoWersjaSQLStatusLabel As Boolean) As Boolean
         Dim DTInfo As New DataTable
-        Dim DTPodmioty2 As New DataTable
         Dim DTBazySQL As New DataTable
         Dim sqlComm As String
         Dim wersjaSQL As Decimal = 0
