@@ -2,14 +2,9 @@ Partial Class Form1
     Inherits System.Windows.Forms.Form
 
     ''' <summary>
-    ''' Numbers are explicit, so members can be reordered without changing any value. Most Obj
-    ''' members are their Usr counterpart plus 100, e.g. KasyUsr 3 and KasyObj 103.
+    ''' Most Obj members are their Usr counterpart plus 100, e.g. KasyUsr 3 and KasyObj 103.
     ''' </summary>
     Public Enum opcjeEnum
-        ''' <summary>
-        ''' Zero is the default of any uninitialized opcjeEnum variable, so such a variable reads as
-        ''' Start.
-        ''' </summary>
         Start = 0
         ZestawieniaUsr = 1
         MagazynyUsr = 2

@@ -6,50 +6,23 @@ Partial Public Class Form1
 
     ' to są zmienne które trzymają służbowe dane programu takie jak: licencja, wersja, i dane aplikacyjne w DB_Administracja
     Public LicInfo As RALSAZALicense
-    ''' <summary>
-    ''' Shared, so one value serves the whole process and every Form1 instance reads and writes the
-    ''' same copy. As a Short it holds only -32768 to 32767.
-    ''' </summary>
     Public Shared pdm_idx As Short
-    ''' <summary>
-    ''' Holds DateTime.MinValue until assigned, so any comparison made before loading treats the
-    ''' date as already past.
-    ''' </summary>
     Public Shared Data_Waznosci_Hasla As DateTime
-    ''' <summary>
-    ''' Starts at 0 until assigned. It is Shared like the fields above, so opening a second Form1
-    ''' does not reset it.
-    ''' </summary>
     Public Shared Liczba_Stanowisk As Integer
     'pobranie danych konfiguracyjnych do struktury konf
     Public Shared konf As Konfiguracja_RALSAZA
 
 
-    ''' <summary>
-    ''' A Const is copied into every assembly that reads it at build time. Changing it means
-    ''' rebuilding those assemblies as well as this one.
-    ''' </summary>
     Public Const Reg_Proj_Update_Url As String = "https://updates.example/dane/AktualneWersje/Profile.xml"
     '  declaration of all global variables
     '**************************************
     Public opcje As opcjeEnum
-    ''' <summary>
-    ''' Takes only 0 to 255. With VB's default overflow checking, assigning a larger or negative
-    ''' number throws OverflowException instead of wrapping.
-    ''' </summary>
     Public opcjaTbc As Byte
     Public opcja_tbl As String
-    ''' <summary>
-    ''' Defaults to False, so the form starts in the not-saved state until code sets it.
-    ''' </summary>
     Public zapisane As Boolean
 
     'zmienne określające które pracowniki wyszukujemy a które nie ukazują się na liście ( ComboMenuBox)
     Public cmbMupraw As ComboMenuBox
-    ''' <summary>
-    ''' Like cmbMupraw above, these menu objects are only declared here. They stay Nothing until
-    ''' assigned, and any member call before that throws NullReferenceException.
-    ''' </summary>
     Public cmbMprac As ComboMenuBox
     Public cmbMUFstat As ComboMenuBox
     Public cmbMKasa As ComboMenuBox
@@ -61,27 +34,15 @@ Partial Public Class Form1
     Public opcUFrodz As Wybor_Opcji
     ' objekt obsługi bazy danych
     Public Myconn As Wspolne_RALSAZA.StructBazaSQL_NonCOM
-    ''' <summary>
-    ''' A separate field from Myconn. Assigning one does not set the other, so each must be set
-    ''' before use.
-    ''' </summary>
     Public MyConn2 As Wspolne_RALSAZA.StructBazaSQL_NonCOM
     '  obiekty tworzone na podstawie niektórych tabel
     Public NowaWersja As UpdateProgramVersion
-    ''' <summary>
-    ''' Declared without bounds, so each of these arrays is Nothing until ReDim or assignment.
-    ''' Reading Length or an element before that throws.
-    ''' </summary>
     Public TblDB() As String
     Public NaglowekTekstowStr() As String
     Public Rstr() As String
     Public MgxStr() As String
     Public BtCopyStr() As String
     Public SQLPoz() As String
-    ''' <summary>
-    ''' Starts at 0. Being an Integer, incrementing it past 2147483647 throws OverflowException
-    ''' under default checking.
-    ''' </summary>
     Public FiskalnaTicks As Integer
 
     'Required by the Windows Form Designer
