@@ -1,7 +1,6 @@
 Imports System.Data.SqlClient
 
 Partial Public Class Form1
-    Inherits System.Windows.Forms.Form
 
     Private Sub dane_right_key(sender As Object, e As KeyEventArgs) Handles DGVdaneRight.KeyUp
         Dim v As Boolean = False

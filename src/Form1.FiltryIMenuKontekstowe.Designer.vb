@@ -1,5 +1,4 @@
 Partial Class Form1
-    Inherits System.Windows.Forms.Form
 
     Friend WithEvents ch2_Grat As System.Windows.Forms.CheckBox
     Friend WithEvents ch2_mGrat As System.Windows.Forms.CheckBox

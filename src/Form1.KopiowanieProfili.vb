@@ -1,7 +1,6 @@
 Imports solsavo.Wspolne_RALSAZA
 Imports System.Data.SqlClient
 Partial Public Class Form1
-    Inherits System.Windows.Forms.Form
 #Region "ZMIENNE"
 #End Region
 #Region "FUNKCJE KOPIOWANIA_WSPOLNE"

@@ -1,6 +1,5 @@
 Imports RALSAZALicenseOffline
 Partial Public Class Form1
-    Inherits System.Windows.Forms.Form
 
     Public Shared WersjaDoPisania As Boolean
 

@@ -1,5 +1,4 @@
 Partial Class Form1
-    Inherits System.Windows.Forms.Form
 
     Friend WithEvents bt_Lok As System.Windows.Forms.Button
     Friend WithEvents bt_Rend As System.Windows.Forms.Button

@@ -1,5 +1,4 @@
 Partial Class Form1
-    Inherits System.Windows.Forms.Form
 
     Friend WithEvents ProfilowanieUrządzeńfiskalnychToolStripMenuItem As ToolStripMenuItem
     Friend WithEvents NaprawaBazyDanychdaneUprawnieńToolStripMenuItem As ToolStripMenuItem

@@ -1,6 +1,5 @@
 Imports SqlTransaction = System.Data.SqlClient.SqlTransaction
 Partial Public Class Form1
-    Inherits System.Windows.Forms.Form
 
     Public Shared DtMgx As DataTable
 

@@ -3,7 +3,6 @@ Imports System.Data
 Imports System.IO
 
 Partial Public Class Form1
-    Inherits System.Windows.Forms.Form
 
     Private Sub UstawDomyslneMenuItem_Click(sender As Object, e As EventArgs) Handles UstawDomyslneMenuItem.Click
         Dim listaId As New List(Of Integer)

@@ -1,7 +1,6 @@
 Imports System.Data.SqlClient
 
 Partial Public Class Form1
-    Inherits System.Windows.Forms.Form
 
     Public Shared DemoIdPrac As Integer
 

@@ -2,7 +2,6 @@ Imports System.Drawing.Printing
 Imports System.Data.SqlClient
 
 Partial Public Class Form1
-    Inherits System.Windows.Forms.Form
 
     ''' <summary>
     ''' Replaces the whole user list of one object. All links for PozId are deleted (in demo mode only

@@ -1,5 +1,4 @@
 Partial Class Form1
-    Inherits System.Windows.Forms.Form
 
     ''' <summary>
     ''' Most Obj members are their Usr counterpart plus 100, e.g. KasyUsr 3 and KasyObj 103.

@@ -1,4 +1,4 @@
-''' <summary>Copying settings between employees (issue 8).</summary>
+''' <summary>Copying settings between employees.</summary>
 <Collection("Program")>
 Public Class KopiowanieTests
     Private Shared ReadOnly Profile As String() = {"zst_EwidProfil", "sl_MagazynProfil", "sl_MagazynPrzesunieciaProfil", "dks_KasaProfil", "dks_KasaTransferProfil", "gt_TransformacjaProfil", "sl__SlownikProfil"}

@@ -1,4 +1,4 @@
-''' <summary>Settings and help menus, exit and the licence login (issue 9).</summary>
+''' <summary>Settings and help menus, exit and the licence login.</summary>
 <Collection("Program")>
 Public Class MenuTests
     <Fact>

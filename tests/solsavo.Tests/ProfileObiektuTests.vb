@@ -1,4 +1,4 @@
-''' <summary>Profiles from the object's side (issue 6).</summary>
+''' <summary>Profiles from the object's side.</summary>
 <Collection("Program")>
 Public Class ProfileObiektuTests
     <Theory>

@@ -1,4 +1,4 @@
-''' <summary>Profiles from the employee's side (issue 5).</summary>
+''' <summary>Profiles from the employee's side.</summary>
 <Collection("Program")>
 Public Class ProfileOsobyTests
     <Theory>

@@ -1,4 +1,4 @@
-''' <summary>The program's start (issues 2 and 4).</summary>
+''' <summary>The program's start.</summary>
 <Collection("Program")>
 Public Class StartTests
     <Fact>

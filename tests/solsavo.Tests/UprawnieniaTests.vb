@@ -1,4 +1,4 @@
-''' <summary>Employee permissions, bulk permissions and the repair of the permission data (issue 7).</summary>
+''' <summary>Employee permissions, bulk permissions and the repair of the permission data.</summary>
 <Collection("Program")>
 Public Class UprawnieniaTests
     <Fact>
