@@ -468,7 +468,7 @@ Partial Public Class Form1
     Private Sub InstrukcjaObsługiToolStripMenuItem_Click(sender As Object, e As EventArgs) Handles InstrukcjaObsługiToolStripMenuItem.Click
         ' Quotes are stripped from the executable path so GetDirectoryName can parse it. If no
         ' directory results, the current directory is used instead.
-        Dim PatchPdf As String = Path.GetDirectoryName(Environment.GetCommandLineArgs(0).Replace(ControlChars.Quote, "").Replace(ControlChars.Quote, "").Replace(ControlChars.Quote, "").Trim)
+        Dim PatchPdf As String = Path.GetDirectoryName(Environment.GetCommandLineArgs(0).Replace(ControlChars.Quote, "").Trim)
         If String.IsNullOrEmpty(PatchPdf) Then
             PatchPdf = Environment.CurrentDirectory
         End If

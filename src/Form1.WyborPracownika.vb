@@ -322,7 +322,7 @@ Partial Public Class Form1
             ' not be Nothing.
             If Not String.IsNullOrEmpty(right_filtr_f8.Trim) AndAlso (opcje = opcjeEnum.ZestawieniaUsr) Then
                 If Not String.IsNullOrEmpty(filtr) Then filtr_dod = "(" & filtr & ") AND "
-                filtr = filtr_dod & IIf(filtr.Length > 0, "Zst_Nazwa Like '%" & right_filtr_f8.Trim.Replace("'", "").Replace("%", "").Replace("*", "").Replace("[", "").Replace("]", "") & "%'", "Zst_Nazwa Like '%" & right_filtr_f8.Trim.Replace("'", "").Replace("%", "").Replace("*", "").Replace("[", "").Replace("]", "") & "%'")
+                filtr = filtr_dod & "Zst_Nazwa Like '%" & right_filtr_f8.Trim.Replace("'", "").Replace("%", "").Replace("*", "").Replace("[", "").Replace("]", "") & "%'"
             End If
             If filtr = "" Then filtr = "1=0"
 
@@ -377,7 +377,6 @@ Partial Public Class Form1
         Else
             DGVPanel.DataSource = dtListaPrac
             DGVPanel.AutoSizeColumnsMode = DataGridViewAutoSizeColumnsMode.Fill
-            DGVPanel.DataSource = dtListaPrac
             DGVPanel.Columns(0).Visible = False
             DGVPanel.Columns(1).HeaderText = "Wybór"
             DGVPanel.Columns(1).AutoSizeMode = DataGridViewAutoSizeColumnMode.None
