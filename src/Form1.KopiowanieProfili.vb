@@ -76,6 +76,7 @@ Partial Public Class Form1
         Dim WorkstationN As String
         Dim IdPracWzr_Str As String = IdPracWzr.ToString
         Dim IdPracDst_Str As String = IdPracDst.ToString
+        Dim ZwolnijBlokadeWzr As String = "DELETE FROM dbo.ins_blokada WHERE obid=" & IdPracWzr_Str & " AND obtype = 165 And obextra = 0"
 
 
         ' User 1 can never be a target of a permission copy.
@@ -235,7 +236,7 @@ Partial Public Class Form1
                 '###############################################################################################################
                 ' Both locks are released whatever happened above (And evaluates both sides); an
                 ' earlier failure still rolls x_ADO_Trans back.
-                x_rez = sql_Exec(x_Conn_2, True, "DELETE FROM dbo.ins_blokada WHERE obid=" & IdPracWzr_Str & " AND obtype = 165 And obextra = 0", "Błąd kasowania blokady użytkownika źródłowego", x_Trans_2, Nothing, 1500) And x_rez
+                x_rez = sql_Exec(x_Conn_2, True, ZwolnijBlokadeWzr, "Błąd kasowania blokady użytkownika źródłowego", x_Trans_2, Nothing, 1500) And x_rez
                 ' The delete matches the obid, obtype and obextra values used when the lock was
                 ' inserted.
                 x_rez = sql_Exec(Myconn.SqlConn, True, "DELETE FROM dbo.ins_blokada WHERE obid=" & IdPracDst_Str & " AND obtype = 165 And obextra = 0", "Błąd kasowania blokady użytkownika docelowego", x_ADO_Trans, Nothing, 1500) And x_rez
@@ -252,7 +253,7 @@ Partial Public Class Form1
                 If x_ADO_Trans IsNot Nothing Then x_ADO_Trans.Rollback()
                 ' The source lock of a separate database is outside x_ADO_Trans, so the rollback
                 ' does not release it.
-                If ZewnetrznaDB AndAlso x_Conn_2 IsNot Nothing Then sql_Exec(x_Conn_2, True, "DELETE FROM dbo.ins_blokada WHERE obid=" & IdPracWzr_Str & " AND obtype = 165 And obextra = 0", "Błąd kasowania blokady użytkownika źródłowego", Nothing, Nothing, 1500)
+                If ZewnetrznaDB AndAlso x_Conn_2 IsNot Nothing Then sql_Exec(x_Conn_2, True, ZwolnijBlokadeWzr, "Błąd kasowania blokady użytkownika źródłowego", Nothing, Nothing, 1500)
                 blad("Błąd zapisu danych uprawnień.", ex, Nothing, Nothing)
                 x_rez = False
             End Try

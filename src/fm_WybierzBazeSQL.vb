@@ -255,7 +255,6 @@ Public Class fm_WybierzBazeSQL
                     End If
                     mcnConnect.Close()
                     System.Data.SqlClient.SqlConnection.ClearPool(mcnConnect)
-                    mcnConnect.Dispose()
                     End Using
                 End If
             Catch ex As Exception
